@@ -1,0 +1,47 @@
+Partial Class frmSheep
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtBCS As SciFiTextbox.SciFiTextbox
+    Friend WithEvents lblBCS As System.Windows.Forms.Label
+    Friend WithEvents txtVDist As SciFiTextbox.SciFiTextbox
+    Friend WithEvents txtHDist As SciFiTextbox.SciFiTextbox
+    Friend WithEvents txtRainfall As SciFiTextbox.SciFiTextbox
+    Friend WithEvents lblRainfall As System.Windows.Forms.Label
+    Friend WithEvents lblBW As System.Windows.Forms.Label
+    Friend WithEvents lblSRW As System.Windows.Forms.Label
+    Friend WithEvents lblF As System.Windows.Forms.Label
+    Friend WithEvents lblWind As System.Windows.Forms.Label
+    Friend WithEvents lblWool As System.Windows.Forms.Label
+    Friend WithEvents lblTp As System.Windows.Forms.Label
+    Friend WithEvents lblTc As System.Windows.Forms.Label
+    Friend WithEvents lblVDist As System.Windows.Forms.Label
+    Friend WithEvents lblHDist As System.Windows.Forms.Label
+    Friend WithEvents grpFOM As System.Windows.Forms.GroupBox
+    Friend WithEvents radCNCPS As System.Windows.Forms.RadioButton
+    Friend WithEvents radIDM As System.Windows.Forms.RadioButton
+    Friend WithEvents radDMI As System.Windows.Forms.RadioButton
+    Friend WithEvents btnMoveUp As System.Windows.Forms.Button
+    Friend WithEvents btnMoveDown As System.Windows.Forms.Button
+    Friend WithEvents chkUseRumDefAdj As System.Windows.Forms.CheckBox
+    Friend WithEvents mnuTools As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTools_AutoRun As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTools_About As System.Windows.Forms.MenuItem
+    Friend WithEvents btnRunCalcs As System.Windows.Forms.Button
+    Friend WithEvents mnuSep4 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSep5 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSep6 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTools_Convert_EU_to_US As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTools_Convert_US_to_EU As System.Windows.Forms.MenuItem
+    Friend WithEvents lblSRW2 As System.Windows.Forms.Label
+    Friend WithEvents btnSaveToLib As System.Windows.Forms.Button
+    Friend WithEvents btnRemoveFromLib As System.Windows.Forms.Button
+    Friend WithEvents mnuTools_Language As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents lblFeedsCollection As System.Windows.Forms.Label
+    Friend WithEvents grpIntakeScalar As System.Windows.Forms.GroupBox
+    Friend WithEvents btnReset As System.Windows.Forms.Button
+    Friend WithEvents nudIntakeScalar As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnSet As System.Windows.Forms.Button
+    Friend WithEvents ProgressBar As System.Windows.Forms.ProgressBar
+
+End Class

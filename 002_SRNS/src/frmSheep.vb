@@ -1,0 +1,411 @@
+Partial Public Class frmSheep
+  Inherits System.Windows.Forms.Form
+
+  Public IntakeScalar As Single
+  Public ResettingScalar As Boolean
+
+  Friend WithEvents grdFeedData As C1.Win.C1FlexGrid.C1FlexGrid
+  Friend WithEvents grdRation As C1.Win.C1FlexGrid.C1FlexGrid
+  Friend WithEvents mnuTools_AdvancedOptions As System.Windows.Forms.MenuItem
+  Friend WithEvents ppvReport As C1.Win.C1Preview.C1PrintPreviewControl
+  Friend WithEvents mnuFile_AutoSave As System.Windows.Forms.MenuItem
+  Friend WithEvents panGrid As System.Windows.Forms.Panel
+  Friend WithEvents panInp6 As System.Windows.Forms.Panel
+  Friend WithEvents lstFeeds As System.Windows.Forms.ListBox
+
+  Public Sub SetUpFeedDataGrid(ByVal F As clsFeed)
+    With grdFeedData
+      .Visible = False
+      .Cols.Count = 2
+      .Cols.Fixed = 1
+      ' There is one row for each label below, 35 in total, so a new field needs this count
+      ' raised.
+      .Rows.Count = 35
+      .Rows.Fixed = 0
+
+      Dim I As Integer = 0
+
+      .Item(I, 0) = RM.GetString("fdFeedName")
+      .Item(I, 1) = F.FeedName
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdCategory")
+      Dim J As Integer
+      Dim Temp1 As String = ""
+      ' The case strings must match the stored category text exactly, spelling included. Any other
+      ' value leaves the cell empty.
+      Select Case F.Category
+        Case "Grass Forage" : Temp1 = RM.GetString("fdGrassForage")
+        Case "Grain Type Forage" : Temp1 = RM.GetString("fdGrainForage")
+        Case "Legume Forage" : Temp1 = RM.GetString("fdLegumeForage")
+        Case "Energy Concentrate" : Temp1 = RM.GetString("fdEnergyConc")
+        Case "Protein Concentrate" : Temp1 = RM.GetString("fdProteinConc")
+        Case "By-Product Feed" : Temp1 = RM.GetString("fdByProduct")
+        Case "Commerical Feed" : Temp1 = RM.GetString("fdCommercial")
+        Case "Mineral" : Temp1 = RM.GetString("fdMineral")
+      End Select
+      .Item(I, 1) = Temp1
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdIFN")
+      If F.IntRefNum <> "" Then
+        .Item(I, 1) = F.IntRefNum
+      Else
+        .Item(I, 1) = "None"
+      End If
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdCost")
+      .Item(I, 1) = Format(CStr(F.Cost), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdForage")
+      .Item(I, 1) = Format(CStr(F.Forage), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdDM")
+      .Item(I, 1) = Format(CStr(F.DM), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdNDF")
+      .Item(I, 1) = Format(CStr(F.NDF), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdLignin")
+      .Item(I, 1) = Format(CStr(F.Lignin), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdCP")
+      .Item(I, 1) = Format(CStr(F.CP), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdStarch")
+      .Item(I, 1) = Format(CStr(F.Starch), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdFat")
+      .Item(I, 1) = Format(CStr(F.Fat), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdAsh")
+      .Item(I, 1) = Format(CStr(F.Ash), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdeNDF")
+      .Item(I, 1) = Format(CStr(F.eNDF), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdSolP")
+      .Item(I, 1) = Format(CStr(F.SolP), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdNPN")
+      .Item(I, 1) = Format(CStr(F.NPN), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdNDFIP")
+      .Item(I, 1) = Format(CStr(F.NDFIP), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdADFIP")
+      .Item(I, 1) = Format(CStr(F.ADFIP), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdCA")
+      .Item(I, 1) = Format(CStr(F.CHO_A), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdCB1")
+      .Item(I, 1) = Format(CStr(F.CHO_B1), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdCB2")
+      .Item(I, 1) = Format(CStr(F.CHO_B2), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdPA")
+      .Item(I, 1) = Format(CStr(F.Protein_A), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdPB1")
+      .Item(I, 1) = Format(CStr(F.Protein_B1), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdPB2")
+      .Item(I, 1) = Format(CStr(F.Protein_B2), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdPB3")
+      .Item(I, 1) = Format(CStr(F.Protein_B3), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdCA_ID")
+      .Item(I, 1) = Format(CStr(F.ID_CHO_A), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdCB1_ID")
+      .Item(I, 1) = Format(CStr(F.ID_CHO_B1), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdCB2_ID")
+      .Item(I, 1) = Format(CStr(F.ID_CHO_B2), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdPA_ID")
+      .Item(I, 1) = Format(CStr(F.ID_Protein_A), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdPB1_ID")
+      .Item(I, 1) = Format(CStr(F.ID_Protein_B1), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdPB2_ID")
+      .Item(I, 1) = Format(CStr(F.ID_Protein_B2), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdPB3_ID")
+      .Item(I, 1) = Format(CStr(F.ID_Protein_B3), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdFat_ID")
+      .Item(I, 1) = Format(CStr(F.ID_Fat), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdAsh_ID")
+      .Item(I, 1) = Format(CStr(F.ID_Ash), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdCalcium")
+      .Item(I, 1) = Format(CStr(F.Ca), "Fixed")
+      I += 1
+
+      .Item(I, 0) = RM.GetString("fdPhosphorus")
+      .Item(I, 1) = Format(CStr(F.P), "Fixed")
+      I += 1
+
+      .ExtendLastCol = True ' extend last column to the width of the grid
+
+      .AutoSizeCol(0)
+
+      ' set the initial width of the second column
+      ' we do this here without autosizing column 1 so it doesn't take too much room
+      .AllowResizing = C1.Win.C1FlexGrid.AllowResizingEnum.Columns
+      ' Column 1 takes the remaining width less 50 px, and is only set when that width is
+      ' positive.
+      If .Width - .Cols(0).Width - 50 > 0 Then .Cols(1).Width = .Width - .Cols(0).Width - 50
+
+      Dim Ht As Long = 0
+      For J = 0 To .Rows.Count - 1
+        ' A height of -1 means the row uses the default size.
+        If .Rows(J).Height = -1 Then
+          Ht = Ht + .Rows.DefaultSize
+        Else
+          Ht = Ht + .Rows(J).Height
+        End If
+      Next J
+
+      ' The grid gets a 1% margin over its rows, capped by the panel space left after the buttons.
+      ' For example, 700 px of rows becomes 707.
+      If 1.01 * Ht < panInp6.Height - 2 * grdFeedData.Top - btnSaveToLib.Height - 30 Then
+        grdFeedData.Height = CInt(1.01 * Ht)
+      Else
+        grdFeedData.Height = panInp6.Height - 2 * grdFeedData.Top - btnSaveToLib.Height - 30
+      End If
+
+      .Styles.EmptyArea.BackColor = Color.White
+
+      .Visible = True
+
+    End With  'grdFeedData
+
+    ' The buttons can only be placed once the grid height is final, and they sit 15 px below it.
+    btnSaveToLib.Top = grdFeedData.Top + grdFeedData.Height + 15
+    btnRemoveFromLib.Top = btnSaveToLib.Top
+  End Sub
+
+  Public Sub SetUpSheep()
+    SetUpInputs()
+    SetUpFeeds(0)
+    SetUpRationReport()
+    mnuFile_AutoSave.Checked = AutoSave
+    mnuTools_AutoRun.Checked = AutoRun
+    mnuTools_AdvancedOptions.Checked = ShowAdvanced
+    Me.Text = RM.GetString("csdMsg6") & " " & LastSimName
+    ResettingScalar = False
+  End Sub
+
+  Public Sub RetrieveSheep()
+    RetrieveInputs()
+  End Sub
+
+
+  Private Sub lstFeeds_SelectedIndexChanged(sender As Object, e As EventArgs)
+
+    Dim F As New clsFeed
+
+    lstFeeds.Select()
+
+    If lstFeeds.SelectedIndex >= 0 Then
+      ' The list index is used directly as the Ration index, so the list has to stay in Ration
+      ' order.
+      F = CType(Sheep.Ration.Item(lstFeeds.SelectedIndex), clsFeed)
+      SetUpFeedDataGrid(F)
+    Else
+      grdFeedData.Visible = False
+    End If
+
+  End Sub
+
+  Public Sub SetUpRationReport()
+    ' SettingUp stays true for the whole rebuild. If the computations fail, the ration still shows
+    ' but the report stays hidden.
+    SettingUp = True
+    If AutoRun Then
+      If Sheep.RunComputations() Then
+        SetUpRation(1.0!)
+        ProgressBar.Visible = True
+        SetUpReport()
+        ProgressBar.Visible = False
+      Else
+        SetUpRation(1.0!)
+        ppvReport.Visible = False
+      End If
+    Else
+      SetUpRation(1.0!)
+      ppvReport.Visible = False
+    End If
+    SettingUp = False
+  End Sub
+
+  Public Sub SetUpRation(Optional ByVal Scalar As Single = 1.0!)
+    Dim F As New clsFeed
+    Dim I As Integer
+    Dim Temp1 As Single
+    Dim Temp2 As Single
+    Dim DMFed As Single = 0.0!
+    Dim AsFed As Single = 0.0!
+
+    grdRation.Visible = False
+    grpIntakeScalar.Visible = False
+    btnRunCalcs.Visible = False
+
+    ppvReport.Visible = False
+
+    ' With no feeds in the ration, the grid, the intake scalar group and the run button all stay
+    ' hidden.
+    If Sheep.NF = 0 Then Exit Sub
+
+    With grdRation
+      .Clear()
+      .Cols.Count = 4
+      ' The rows are the header, the NF feeds, one blank spacer row and the totals row.
+      .Rows.Count = Sheep.NF + 3
+      .Item(0, 0) = RM.GetString("ratFeedName")
+      .Item(0, 1) = RM.GetString("ratDMFed") & vbNewLine & "(kg/d)"
+      .Item(0, 2) = RM.GetString("ratAsFed") & vbNewLine & "(kg/d)"
+      .Item(0, 3) = RM.GetString("ratTotal")
+
+      ' Total dry matter has to be summed before the rows are filled, because each row's share
+      ' divides by it.
+      For I = 0 To Sheep.NF - 1
+        Temp1 = Sheep.QtyFed(I) * Scalar
+        DMFed = DMFed + Temp1
+        ' When Scalar is not 1, the scaled amount is written back into Sheep.QtyFed, so the change
+        ' persists. Calling again with 1.1 scales 2.0 kg to 2.2 and then to 2.42.
+        If Scalar <> 1.0! Then Sheep.QtyFed(I) = Temp1
+      Next I
+
+      I = 0
+      ' QtyFed is indexed by position, so the order of Sheep.Ration must match the order of
+      ' QtyFed.
+      For Each F In Sheep.Ration
+        I += 1
+        Temp1 = CSng(Sheep.QtyFed(I - 1))
+        ' As-fed is dry matter divided by the dry-matter fraction. For example, 0.9 kg DM at 90%
+        ' DM gives 1.0 kg as fed.
+        Temp2 = Temp1 / (F.DM / 100)
+        AsFed += Temp2
+        .Item(I, 0) = F.FeedName
+        .Item(I, 1) = Format(Temp1, "0.000")
+        .Item(I, 2) = Format(Temp2, "0.000")
+        ' The share is this feed's dry matter over the total. For example, 0.9 of 1.8 kg shows
+        ' 50.00%. If every amount is zero, the Single division gives a non-finite value.
+        .Item(I, 3) = Format(Temp1 / DMFed, "Percent")
+      Next F
+
+      ' This skips the blank row to reach the totals row at index NF + 2, which holds only when
+      ' Ration has NF items.
+      I += 2
+      .Item(I, 0) = RM.GetString("ratTotal")
+      .Item(I, 1) = Format(DMFed, "0.000")
+      .Item(I, 2) = Format(AsFed, "0.000")
+      .Item(I, 3) = "100.00%"
+
+    End With  'grdRation
+
+    With grdRation
+      .ExtendLastCol = True
+      .AutoSizeCols()
+
+      Dim Ht As Long = 0
+      For I = 0 To .Rows.Count - 1
+        If .Rows(I).Height = -1 Then
+          Ht = Ht + .Rows.DefaultSize
+        Else
+          Ht = Ht + .Rows(I).Height
+        End If
+      Next I
+
+      Dim Ht2 As Long = btnRunCalcs.Top - grdRation.Top - grpIntakeScalar.Height - 50
+
+      If Ht < 1.05 * Ht2 - 2 * grdRation.Top Then
+        grdRation.Height = CInt(1.05 * Ht)
+      Else
+        grdRation.Height = CInt(Ht2)
+      End If
+
+      .Styles.EmptyArea.BackColor = Color.White
+
+      ' The panel is 2% wider than the four columns, plus the grid's left offset on each side.
+      panGrid.Width = CInt(1.02 * (.Cols(0).Width + .Cols(1).Width + .Cols(2).Width + .Cols(3).Width) + 2 * grdRation.Left)
+
+      grdRation.Visible = True
+      grpIntakeScalar.Visible = True
+      ' The scalar group goes below the grid, so it must be placed after the grid height is set.
+      grpIntakeScalar.Top = grdRation.Top + grdRation.Height + 20
+      grpIntakeScalar.Left = CInt((panGrid.Width - grpIntakeScalar.Width) / 2)
+
+      grpIntakeScalar.Text = RM.GetString("ratIntakeScalar") + " (%)"
+      btnSet.Text = RM.GetString("ratSet")
+      btnReset.Text = RM.GetString("ratReset")
+      ' The control shows percent, so a scalar of 1.0 shows as 100.
+      nudIntakeScalar.Value = CInt(IntakeScalar * 100.0!)
+
+      If AutoRun = False Then
+        btnRunCalcs.Text = RM.GetString("ratRunComps")
+        btnRunCalcs.Visible = True
+      ElseIf Scalar <> 1.0! Then
+        ' This keeps a computation run from starting while another is in progress.
+        If RunningComps = True Then Exit Sub
+        RunningComps = True
+        ppvReport.Visible = False
+        If Sheep.RunComputations() Then
+          SetUpReport()
+          ppvReport.Visible = True
+        End If
+        RunningComps = False
+      End If
+
+      ppvReport.Visible = True
+
+    End With  'grdRation
+
+  End Sub
+
+  Private Sub frmSheep_Load(sender As Object, e As EventArgs)
+    SetUpSheep()
+    ' The form is resized after SetUpSheep has sized the grids and the panel.
+    ResizeForm()
+  End Sub
+
+End Class

@@ -295,7 +295,7 @@ Public Class frmAddFeeds
     End Sub
 
     Private Sub ShowFeeds(ByVal Feeds As ArrayList)
-        If IsNothing(Feeds) Or Feeds.Count = 0 Then     'If the feeds is empty, then exit out of this sub.
+        If IsNothing(Feeds) OrElse Feeds.Count = 0 Then     'If the feeds is empty, then exit out of this sub.
             grdFeedData.Visible = False
             Exit Sub
         End If

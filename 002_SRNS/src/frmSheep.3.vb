@@ -332,7 +332,7 @@ Partial Public Class frmSheep
         ' rumen-deficiency note can appear. If neither applies, the string stays empty and the
         ' footer's centre cell is left blank.
         If modSheep.Sheep.FOM_Mode <> clsSheep.FOM_Mode_Enum.FOM_DMI Then
-            If modSheep.Sheep.FOM_Mode = clsSheep.FOM_Mode_Enum.FOM_LigninMethod Then
+            If modSheep.Sheep.FOM_Mode = clsSheep.FOM_Mode_Enum.FOM_CNCPS Then
                 FOMString = modSheep.RM.GetString("rpFOM_CNCPS")
             Else
                 FOMString = modSheep.RM.GetString("rpFOM_IDM")

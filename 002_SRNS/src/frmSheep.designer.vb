@@ -1,5 +1,18 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmSheep
     Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
 
     Friend WithEvents txtBCS As SciFiTextbox.SciFiTextbox
     Friend WithEvents lblBCS As System.Windows.Forms.Label
@@ -43,5 +56,34 @@ Partial Class frmSheep
     Friend WithEvents nudIntakeScalar As System.Windows.Forms.NumericUpDown
     Friend WithEvents btnSet As System.Windows.Forms.Button
     Friend WithEvents ProgressBar As System.Windows.Forms.ProgressBar
+    Friend WithEvents mnuMain As System.Windows.Forms.MainMenu
+    Friend WithEvents mnuFile As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFile_NewSimulation As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFile_LoadSimulation As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFile_Save As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFile_Exit As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSep1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSep2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSep3 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents panInp2 As System.Windows.Forms.Panel
+    Friend WithEvents panInp3 As System.Windows.Forms.Panel
+    Friend WithEvents panInp4 As System.Windows.Forms.Panel
+    Friend WithEvents panInp5 As System.Windows.Forms.Panel
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
+    Friend WithEvents Splitter3 As System.Windows.Forms.Splitter
+    Friend WithEvents Splitter8 As System.Windows.Forms.Splitter
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents radNone As System.Windows.Forms.RadioButton
+    Friend WithEvents radNRC1985 As System.Windows.Forms.RadioButton
+    Friend WithEvents radEisemannTedeschi As System.Windows.Forms.RadioButton
+    Friend WithEvents btnAddFeeds As System.Windows.Forms.Button
+    Friend WithEvents btnRemoveFeed As System.Windows.Forms.Button
+    Friend WithEvents pdocReport As C1.C1Preview.C1PrintDocument
 
 End Class

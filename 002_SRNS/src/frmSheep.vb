@@ -41,7 +41,7 @@ Partial Public Class frmSheep
         Case "Energy Concentrate" : Temp1 = RM.GetString("fdEnergyConc")
         Case "Protein Concentrate" : Temp1 = RM.GetString("fdProteinConc")
         Case "By-Product Feed" : Temp1 = RM.GetString("fdByProduct")
-        Case "Commerical Feed" : Temp1 = RM.GetString("fdCommercial")
+        Case "Commercial Feed" : Temp1 = RM.GetString("fdCommercial")
         Case "Mineral" : Temp1 = RM.GetString("fdMineral")
       End Select
       .Item(I, 1) = Temp1
@@ -293,13 +293,13 @@ Partial Public Class frmSheep
 
     ' With no feeds in the ration, the grid, the intake scalar group and the run button all stay
     ' hidden.
-    If Sheep.NF = 0 Then Exit Sub
+    If Sheep.FeedCount = 0 Then Exit Sub
 
     With grdRation
       .Clear()
       .Cols.Count = 4
       ' The rows are the header, the NF feeds, one blank spacer row and the totals row.
-      .Rows.Count = Sheep.NF + 3
+      .Rows.Count = Sheep.FeedCount + 3
       .Item(0, 0) = RM.GetString("ratFeedName")
       .Item(0, 1) = RM.GetString("ratDMFed") & vbNewLine & "(kg/d)"
       .Item(0, 2) = RM.GetString("ratAsFed") & vbNewLine & "(kg/d)"
@@ -307,7 +307,7 @@ Partial Public Class frmSheep
 
       ' Total dry matter has to be summed before the rows are filled, because each row's share
       ' divides by it.
-      For I = 0 To Sheep.NF - 1
+      For I = 0 To Sheep.FeedCount - 1
         Temp1 = Sheep.QtyFed(I) * Scalar
         DMFed = DMFed + Temp1
         ' When Scalar is not 1, the scaled amount is written back into Sheep.QtyFed, so the change
@@ -401,6 +401,178 @@ Partial Public Class frmSheep
     End With  'grdRation
 
   End Sub
+
+  ''' <summary>
+  ''' The animal types clsSheep accepts, in list order. Each is shown through the RM key "at" and
+  ''' its name without spaces, so the list index maps a shown type back to its English name.
+  ''' </summary>
+  Private ReadOnly AnimalTypes() As String = {"Lactating Ewe", "Dry Ewe", "Ram", "Sheep Wether", _
+    "Male Lamb", "Female Lamb", "Lactating Does", "Dry Does", "Billy", "Goat Wether", "Male Kid", "Female Kid"}
+
+  Public Sub SetUpInputs()
+    lblAnimalType.Text = RM.GetString("mnAnimalType")
+    lblAge.Text = RM.GetString("mnAge")
+    lblBW.Text = RM.GetString("mnBW")
+    lblSRW.Text = RM.GetString("mnSRW")
+    lblSRW2.Text = RM.GetString("mnSRW2")
+    lblF.Text = RM.GetString("mnWoolDepth")
+    lblWool.Text = RM.GetString("mnWoolProduction")
+    lblTc.Text = RM.GetString("mnTemp")
+    lblTp.Text = RM.GetString("mnPrevTemp")
+    lblWind.Text = RM.GetString("mnWind")
+    lblRainfall.Text = RM.GetString("mnRainfall")
+    lblHDist.Text = RM.GetString("mnHDist")
+    lblVDist.Text = RM.GetString("mnVDist")
+    lblBCS.Text = RM.GetString("mnBCS")
+    lblDaysPreg.Text = RM.GetString("mnDaysPreg")
+    lblDaysinMilk.Text = RM.GetString("mnDaysinMilk")
+    lblWc.Text = RM.GetString("mnLambBW")
+    lblYn.Text = RM.GetString("mnMilkYield")
+    lblPQ.Text = RM.GetString("mnMilkFat")
+    lblPP.Text = RM.GetString("mnMilkProtein")
+    radIndigenous.Text = RM.GetString("mnIndigenous")
+
+    ' The type is selected first, because its handler re-expresses the age box in months or years
+    ' and shows the inputs that apply to the type. The age value is set after it.
+    cboAnimalType.Items.Clear()
+    For Each AT As String In AnimalTypes
+      cboAnimalType.Items.Add(RM.GetString("at" & Replace(AT, " ", "")))
+    Next
+    cboAnimalType.SelectedIndex = Array.IndexOf(AnimalTypes, Sheep.AnimalType)
+
+    ' The designer leaves the weights without units. Every box takes the units switch before its
+    ' value.
+    txtBW.MetricUnits = "kg"
+    txtSRW.MetricUnits = "kg"
+    txtWc.MetricUnits = "kg"
+    For Each T As SciFiTextbox.SciFiTextbox In New SciFiTextbox.SciFiTextbox() {txtAge, txtBW, txtSRW, txtF, txtWool, _
+        txtTc, txtTp, txtWind, txtRainfall, txtHDist, txtVDist, txtBCS, txtDaysPreg, txtDaysinMilk, txtWc, txtYn, txtPQ, txtPP}
+      T.Metric = Metric
+    Next
+
+    With Sheep
+      If txtAge.MetricUnits = "mo" Then
+        txtAge.Value = .Age * 12
+      Else
+        txtAge.Value = .Age
+      End If
+      If radSBW.Checked Then
+        txtBW.Value = .SBW
+      Else
+        txtBW.Value = .FBW
+      End If
+      txtSRW.Value = .SRWat25
+      txtF.Value = .ReferenceThermalLength
+      txtWool.Value = .Wool
+      txtTc.Value = .AmbientTemperature
+      txtTp.Value = .BaselineTemperature
+      txtWind.Value = .Wind
+      txtRainfall.Value = .Rainfall
+      txtHDist.Value = .HDist
+      txtVDist.Value = .VDist
+      txtBCS.Value = .BCS
+      txtDaysPreg.Value = .DaysPreg
+      txtDaysinMilk.Value = .DaysinMilk
+      txtWc.Value = .FoetusCount
+      txtYn.Value = .MilkYield
+      txtPQ.Value = .MilkFatPercent
+      txtPP.Value = .MilkProteinPercent
+      radIndigenous.Checked = .Indigenous
+
+      radCNCPS.Checked = (.FOM_Mode = clsSheep.FOM_Mode_Enum.FOM_CNCPS)
+      radIDM.Checked = (.FOM_Mode = clsSheep.FOM_Mode_Enum.FOM_IDM)
+      radDMI.Checked = (.FOM_Mode = clsSheep.FOM_Mode_Enum.FOM_DMI)
+      radNone.Checked = (.recycledN_mode = clsSheep.RecycledN_Mode_Enum.RecycledN_None)
+      radNRC1985.Checked = (.recycledN_mode = clsSheep.RecycledN_Mode_Enum.RecycledN_NRC1985)
+      radEisemannTedeschi.Checked = (.recycledN_mode = clsSheep.RecycledN_Mode_Enum.RecycledN_ET2016)
+    End With
+
+    chkUseRumDefAdj.Checked = UseRumDefAdj
+    ChkEVGforSheep.Checked = UseEVGforSheep
+    chkUseRumDefAdj.Visible = ShowAdvanced
+    ChkEVGforSheep.Visible = ShowAdvanced
+    grpFOM.Visible = ShowAdvanced
+  End Sub
+
+  Public Sub RetrieveInputs()
+    With Sheep
+      .AnimalType = AnimalTypes(cboAnimalType.SelectedIndex)
+      If txtAge.MetricUnits = "mo" Then
+        .Age = txtAge.Value / 12
+      Else
+        .Age = txtAge.Value
+      End If
+      ' BCS goes first, because the weight setters derive the weight at BCS 2.5 from it.
+      .BCS = txtBCS.Value
+      If radSBW.Checked Then
+        .SBW = txtBW.Value
+      Else
+        .FBW = txtBW.Value
+      End If
+      .SRWat25 = txtSRW.Value
+      .ReferenceThermalLength = txtF.Value
+      .Wool = txtWool.Value
+      .AmbientTemperature = txtTc.Value
+      .BaselineTemperature = txtTp.Value
+      .Wind = txtWind.Value
+      .Rainfall = txtRainfall.Value
+      .HDist = txtHDist.Value
+      .VDist = txtVDist.Value
+      .DaysPreg = txtDaysPreg.Value
+      .DaysinMilk = txtDaysinMilk.Value
+      .FoetusCount = txtWc.Value
+      .MilkYield = txtYn.Value
+      .MilkFatPercent = txtPQ.Value
+      .MilkProteinPercent = txtPP.Value
+      .Indigenous = radIndigenous.Checked
+
+      If radCNCPS.Checked Then
+        .FOM_Mode = clsSheep.FOM_Mode_Enum.FOM_CNCPS
+      ElseIf radIDM.Checked Then
+        .FOM_Mode = clsSheep.FOM_Mode_Enum.FOM_IDM
+      Else
+        .FOM_Mode = clsSheep.FOM_Mode_Enum.FOM_DMI
+      End If
+      If radNone.Checked Then
+        .recycledN_mode = clsSheep.RecycledN_Mode_Enum.RecycledN_None
+      ElseIf radEisemannTedeschi.Checked Then
+        .recycledN_mode = clsSheep.RecycledN_Mode_Enum.RecycledN_ET2016
+      Else
+        .recycledN_mode = clsSheep.RecycledN_Mode_Enum.RecycledN_NRC1985
+      End If
+    End With
+
+    UseRumDefAdj = chkUseRumDefAdj.Checked
+    UseEVGforSheep = ChkEVGforSheep.Checked
+  End Sub
+
+  ''' <summary>
+  ''' Lists the ration's feeds in ration order and selects the one at Index, whose selection shows
+  ''' it in the feed grid.
+  ''' </summary>
+  Public Sub SetUpFeeds(ByVal Index As Integer)
+    lstFeeds.Items.Clear()
+    For Each F As clsFeed In Sheep.Ration
+      lstFeeds.Items.Add(F.FeedName)
+    Next
+    If lstFeeds.Items.Count > 0 Then
+      lstFeeds.SelectedIndex = Index
+    Else
+      grdFeedData.Visible = False
+    End If
+  End Sub
+
+  ''' <summary>
+  ''' With Auto Save on, the simulation on screen is saved to LastSimulation. Closing may always go
+  ''' on.
+  ''' </summary>
+  Public Function ExitProgram() As Boolean
+    If AutoSave Then
+      RetrieveSheep()
+      SaveSimulation(LastSimulation)
+    End If
+    Return True
+  End Function
 
   Private Sub frmSheep_Load(sender As Object, e As EventArgs)
     SetUpSheep()

@@ -1402,6 +1402,7 @@ Partial Class frmSheep
         Me.ClientSize = New System.Drawing.Size(1258, 964)
         Me.Controls.Add(Me.tbcInputs)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
         Me.Menu = Me.mnuMain
         Me.MinimumSize = New System.Drawing.Size(1280, 1020)
         Me.Name = "frmSheep"

@@ -15,7 +15,7 @@ Partial Public Class frmSheep
     ''' <summary>
     ''' Pulls the on-screen values into Sheep first, so the saved file matches what the form shows.
     ''' </summary>
-    Private Sub mnuFile_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuFile_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFile_Save.Click
 
         RetrieveSheep()
 
@@ -44,7 +44,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub grdFeedData_BeforeEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub grdFeedData_BeforeEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdFeedData.BeforeEdit
 
         ' Column 0 holds the property labels and is never editable.
         If e.Col = 0 Then
@@ -72,7 +72,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub grdFeedData_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs)
+    Private Sub grdFeedData_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles grdFeedData.ValidateEdit
         Dim s As String
         Dim SMO As String
         Dim ValidFeed As Boolean
@@ -192,7 +192,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub grdFeedData_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub grdFeedData_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdFeedData.AfterEdit
         Dim SMO, c, Header As String
         Dim TempFeed As New clsFeed
         Dim i, Indx As Integer
@@ -262,7 +262,7 @@ Partial Public Class frmSheep
         End Select
     End Sub
 
-    Private Sub grdRation_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs)
+    Private Sub grdRation_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles grdRation.ValidateEdit
 
         Try
             ' Text that cannot be parsed, or is negative, is refused.
@@ -281,7 +281,7 @@ Partial Public Class frmSheep
         End Try
     End Sub
 
-    Private Sub grdRation_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub grdRation_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdRation.AfterEdit
         Dim FdName As String
         Dim Amt As Single
         Dim i As Integer
@@ -330,7 +330,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub grdRation_BeforeEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub grdRation_BeforeEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdRation.BeforeEdit
 
         ' Column 0 holds the feed names and column 3 is read-only.
         If e.Col = 0 Then
@@ -347,7 +347,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub tbcInputs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tbcInputs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbcInputs.SelectedIndexChanged
 
         ' SettingUp blocks re-entry while the tabs are being refreshed.
         If Not SettingUp Then

@@ -43,7 +43,7 @@ Partial Public Class frmSheep
     ''' Both radio handlers run the same code, since either toggle fires them. The box always shows
     ''' the weight matching radSBW.
     ''' </summary>
-    Private Sub radSBW_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub radSBW_CheckedChanged(sender As Object, e As EventArgs) Handles radSBW.CheckedChanged
         If radSBW.Checked Then
             txtBW.Value = CSng(Sheep.SBW)
         Else
@@ -52,7 +52,7 @@ Partial Public Class frmSheep
 
     End Sub
 
-    Private Sub radFBW_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub radFBW_CheckedChanged(sender As Object, e As EventArgs) Handles radFBW.CheckedChanged
         If radSBW.Checked Then
             txtBW.Value = CSng(Sheep.SBW)
         Else
@@ -60,7 +60,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub mnuFile_AutoSave_Click(sender As Object, e As EventArgs)
+    Private Sub mnuFile_AutoSave_Click(sender As Object, e As EventArgs) Handles mnuFile_AutoSave.Click
         If Not mnuFile_AutoSave.Checked Then
             mnuFile_AutoSave.Checked = True
             AutoSave = True
@@ -70,7 +70,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub mnuFile_SaveAs_Click(sender As Object, e As EventArgs)
+    Private Sub mnuFile_SaveAs_Click(sender As Object, e As EventArgs) Handles mnuFile_SaveAs.Click
         Dim simName As String
         Dim simFile As FileInfo
 
@@ -99,7 +99,7 @@ Partial Public Class frmSheep
         Text = simName
     End Sub
 
-    Private Sub mnuFile_LoadSimulation_Click(sender As Object, e As EventArgs)
+    Private Sub mnuFile_LoadSimulation_Click(sender As Object, e As EventArgs) Handles mnuFile_LoadSimulation.Click
         Dim simName As String
         Dim simFile As FileInfo
 
@@ -135,13 +135,18 @@ Partial Public Class frmSheep
         SetUpSheep()
     End Sub
 
-    Private Sub mnuFile_NewSimulation_Click(sender As Object, e As EventArgs)
+    Private Sub mnuFile_NewSimulation_Click(sender As Object, e As EventArgs) Handles mnuFile_NewSimulation.Click
         CreateDefaultSimulation()
         ' A new default simulation is immediately passed to Save As so it gets a file name.
         mnuFile_SaveAs.PerformClick()
     End Sub
 
-    Private Sub frmSheep_Closing(sender As Object, e As CancelEventArgs)
+    Private Sub mnuFile_Exit_Click(sender As Object, e As EventArgs) Handles mnuFile_Exit.Click
+        ' Closing the window runs frmSheep_Closing, which saves as the settings say.
+        Me.Close()
+    End Sub
+
+    Private Sub frmSheep_Closing(sender As Object, e As CancelEventArgs) Handles MyBase.Closing
         ' Closing is cancelled when ExitProgram returns False. Default data is saved only when the
         ' close goes ahead.
         If ExitProgram() = False Then
@@ -151,7 +156,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub lstFeeds_SelectedValueChanged(sender As Object, e As EventArgs)
+    Private Sub lstFeeds_SelectedValueChanged(sender As Object, e As EventArgs) Handles lstFeeds.SelectedValueChanged
         Dim sFeed As clsFeed
         Dim sFeedName As String
         Dim iLoop As Integer
@@ -178,7 +183,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub grdRation_EnterCell(sender As Object, e As EventArgs)
+    Private Sub grdRation_EnterCell(sender As Object, e As EventArgs) Handles grdRation.EnterCell
         ' Only columns 1 and 2 open for editing. The last two rows never do.
         If grdRation.RowSel < grdRation.Rows.Count - 2 _
           AndAlso (grdRation.ColSel > 0 _
@@ -187,7 +192,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub tbcInputs_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub tbcInputs_KeyUp(sender As Object, e As KeyEventArgs) Handles tbcInputs.KeyUp
         ' Modifiers must equal exactly Ctrl+Alt, so adding Shift does nothing. Unlike the Ctrl+A
         ' handler on the form, this one leaves the menu check mark unchanged.
         If e.KeyCode = Keys.A And e.Modifiers = (System.Windows.Forms.Keys.Control Or Keys.Alt) Then
@@ -205,7 +210,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub cboAnimalType_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboAnimalType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboAnimalType.SelectedIndexChanged
         ' Changes input options depending on animal type.
         Dim age As Single
 
@@ -295,7 +300,7 @@ Partial Public Class frmSheep
 
     End Sub
 
-    Private Sub btnAddFeeds_Click(sender As Object, e As EventArgs)
+    Private Sub btnAddFeeds_Click(sender As Object, e As EventArgs) Handles btnAddFeeds.Click
         Dim addFeedForm As frmAddFeeds
 
         addFeedForm = New frmAddFeeds
@@ -303,7 +308,7 @@ Partial Public Class frmSheep
 
     End Sub
 
-    Private Sub btnRemoveFeed_Click(sender As Object, e As EventArgs)
+    Private Sub btnRemoveFeed_Click(sender As Object, e As EventArgs) Handles btnRemoveFeed.Click
         Dim feedDesc As String
         Dim sFeed As clsFeed
         Dim iLoop As Integer
@@ -346,7 +351,7 @@ Partial Public Class frmSheep
 
     End Sub
 
-    Private Sub frmSheep_Resize(sender As Object, e As EventArgs)
+    Private Sub frmSheep_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
         ResizeForm()
     End Sub
     Public Sub ResizeForm()
@@ -496,7 +501,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub frmSheep_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub frmSheep_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         ' Ctrl+A toggles the advanced controls and keeps the Advanced Options menu check in step.
         If e.KeyCode = Keys.A And e.Modifiers = Keys.Control Then
             If ShowAdvanced Then
@@ -565,7 +570,7 @@ Partial Public Class frmSheep
         aboutForm.ShowDialog()
     End Sub
 
-    Private Sub txtBW_Leave(sender As Object, e As EventArgs)
+    Private Sub txtBW_Leave(sender As Object, e As EventArgs) Handles txtBW.Leave
         ' The typed weight goes back to whichever of SBW or FBW the radio selection currently
         ' shows.
         If radSBW.Checked Then

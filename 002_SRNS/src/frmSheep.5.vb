@@ -223,7 +223,7 @@ Partial Public Class frmSheep
     End Sub
 #End Region
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
         Dim upd As New WebUpdate.clsWebUpdate
         upd.url = "https://updates.example/download/" 'The path on the webserver that contains the update info
         upd.updatefile = "update.txt" 'The name of the file containing the update info
@@ -306,7 +306,7 @@ Partial Public Class frmSheep
         upd = Nothing
     End Sub
 
-    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
         ' The path is built from the executable's folder, so it does not depend on the working
         ' directory.
         Dim fileName As String = System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\manual\srns_quick_help.pdf"
@@ -323,7 +323,7 @@ Partial Public Class frmSheep
         End Try
     End Sub
 
-    Private Sub mnuTools_AdvancedOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTools_AdvancedOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTools_AdvancedOptions.Click
         'Toggle on the ability to modify variables
         'that are usually fixed and not visible to the user.
         'Only use advice when modifying these values.

@@ -574,7 +574,7 @@ Partial Public Class frmSheep
     Return True
   End Function
 
-  Private Sub frmSheep_Load(sender As Object, e As EventArgs)
+  Private Sub frmSheep_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     SetUpSheep()
     ' The form is resized after SetUpSheep has sized the grids and the panel.
     ResizeForm()

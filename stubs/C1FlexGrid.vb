@@ -443,11 +443,14 @@ Namespace C1.Win.C1FlexGrid
 
         ''' <summary>Shows the fixed rows and columns as headers.</summary>
         Friend Sub ApplyFixed()
+            ' Fixed rows and columns are frozen too, so they stay in view while the rest scrolls.
             For I As Integer = 0 To mView.Rows.Count - 1
                 SetHeaderStyle(mView.Rows(I).DefaultCellStyle, I < mRows.Fixed)
+                mView.Rows(I).Frozen = I < mRows.Fixed
             Next
             For I As Integer = 0 To mView.Columns.Count - 1
                 SetHeaderStyle(mView.Columns(I).DefaultCellStyle, I < mCols.Fixed)
+                mView.Columns(I).Frozen = I < mCols.Fixed
             Next
         End Sub
 

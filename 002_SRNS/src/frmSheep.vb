@@ -1,7 +1,7 @@
 Partial Public Class frmSheep
   Inherits System.Windows.Forms.Form
 
-  Public IntakeScalar As Single
+  Public IntakeScalar As Single = 1.0!
   Public ResettingScalar As Boolean
 
   Friend WithEvents grdFeedData As C1.Win.C1FlexGrid.C1FlexGrid

@@ -557,6 +557,10 @@ Partial Public Class frmSheep
                 SetUpReport()
                 ppvReport.Visible = True
                 ProgressBar.Visible = False
+            Else
+                ' With no amounts fed the report holds only its "no ration" message.
+                SetUpReport()
+                ppvReport.Visible = True
             End If
             RunningComps = False
             SettingUp = False

@@ -4,7 +4,8 @@
 set -eo pipefail
 cd "$(dirname "$0")"
 dotnet build SRNS.slnx -nologo -v quiet
-runner=$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
+runner=${packages}xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 # The program's tests write their Documents folder under a home of their own.
 export HOME=$(mktemp -d) MONO_IOMAP=all
 mono "$runner" 001_SciFiTextbox/tests/bin/Debug/net48/SciFiTextbox.Tests.dll \

@@ -3,11 +3,10 @@
 ' button); it has only the members they use.
 '
 ' The evaluation stays in force. CheckReg counts every call in a plain text file named after
-' ApplicationName (ApplicationName & ".eval") in the folder Pathname. The file holds three lines:
-' the number of uses counted, the date of the first use and the date of the last use (yyyy-MM-dd).
+' ApplicationName (ApplicationName & ".eval") in the folder Pathname; the file holds the number of
+' uses counted.
 ' No registration key exists: ShowReg only tells the user that the copy is not registered and
 ' where to register, and nothing makes the copy registered.
-Imports System.Globalization
 Imports System.IO
 
 Namespace CryptoRegLib
@@ -25,8 +24,7 @@ Namespace CryptoRegLib
 
         Public Property MaxAttempt As Integer           'Stored only: no key can be entered, so no attempt fails
         Public Property ProtectionType As ProtectioPCType
-        ' Set by the caller to the limit ("10" uses, "10" days or a date); CheckReg sets it to the
-        ' uses left, the days left or the end date.
+        ' Set by the caller to the number of uses allowed ("10"); CheckReg sets it to the uses left.
         Public Property Protectionvalue As String = ""
         Public Property LinkRegistration As String = ""
         Public Property Pathname As String = ""         'Folder of the counter file
@@ -36,13 +34,11 @@ Namespace CryptoRegLib
         Public Property ApplicationName As String = ""  'Name of the counter file
         Public Property RegisterNow As Boolean
 
-        Private Const DateFormat As String = "yyyy-MM-dd"
-
         ''' <summary>
         ''' With RegisterNow set, shows the registration prompt and returns False: the copy stays
         ''' unregistered and no use is counted. Otherwise counts one use and returns True while the
-        ''' evaluation set in ProtectionType and Protectionvalue has not run out, False once it has
-        ''' or when the use cannot be recorded.
+        ''' times-used evaluation (the only kind SRNS sets) has uses left, with Protectionvalue set to
+        ''' the uses left; False once they are used up, or when the use cannot be recorded.
         ''' </summary>
         Public Function CheckReg() As Boolean
             If RegisterNow Then
@@ -50,61 +46,23 @@ Namespace CryptoRegLib
                 Return False
             End If
 
-            Dim ThisDay As Date = Date.Today
             Dim Uses As Integer = 0
-            Dim FirstUse As Date = ThisDay
-            Dim LastUse As Date = ThisDay
+            Dim Limit As Integer
             Dim FileName As String = Path.Combine(Pathname, ApplicationName & ".eval")
 
             Try
-                If File.Exists(FileName) Then
-                    ' A counter file that cannot be read counts as an ended evaluation.
-                    Dim Lines() As String = File.ReadAllLines(FileName)
-                    If Lines.Length < 3 _
-                       OrElse Not Integer.TryParse(Lines(0), Uses) _
-                       OrElse Not Date.TryParseExact(Lines(1), DateFormat, CultureInfo.InvariantCulture, DateTimeStyles.None, FirstUse) _
-                       OrElse Not Date.TryParseExact(Lines(2), DateFormat, CultureInfo.InvariantCulture, DateTimeStyles.None, LastUse) _
-                       OrElse Uses < 0 OrElse FirstUse > LastUse Then
-                        Return False
-                    End If
-                    ' A clock set back before the last use ends the evaluation.
-                    If ThisDay < LastUse Then Return False
-                End If
-
+                ' A counter file that cannot be read counts as an ended evaluation.
+                If File.Exists(FileName) AndAlso Not Integer.TryParse(File.ReadAllText(FileName).Trim(), Uses) Then Return False
                 Uses += 1
-                File.WriteAllLines(FileName, New String() {CStr(Uses), FirstUse.ToString(DateFormat, CultureInfo.InvariantCulture), ThisDay.ToString(DateFormat, CultureInfo.InvariantCulture)})
+                File.WriteAllText(FileName, CStr(Uses))
             Catch
                 ' The use could not be recorded, so it cannot be allowed.
                 Return False
             End Try
 
-            Select Case CInt(ProtectionType)
-                Case ProtectioPCType.pcEval
-                    Dim Limit As Integer
-                    If Not Integer.TryParse(Protectionvalue, Limit) Then Return False
-                    If Uses > Limit Then Return False
-                    Protectionvalue = CStr(Limit - Uses)
-                    Return True
-
-                Case ProtectioPCType.pcNumber
-                    Dim Limit As Integer
-                    If Not Integer.TryParse(Protectionvalue, Limit) Then Return False
-                    ' The day of the first use is day 1, so "10" days allows day 1 through day 10.
-                    Dim DaysLeft As Integer = Limit - CInt((ThisDay - FirstUse).TotalDays)
-                    If DaysLeft <= 0 Then Return False
-                    Protectionvalue = CStr(DaysLeft)
-                    Return True
-
-                Case ProtectioPCType.pcTime
-                    Dim EndDate As Date
-                    If Not Date.TryParse(Protectionvalue, EndDate) Then Return False
-                    If ThisDay > EndDate.Date Then Return False
-                    Protectionvalue = EndDate.ToShortDateString()
-                    Return True
-
-                Case Else
-                    Return False
-            End Select
+            If ProtectionType <> ProtectioPCType.pcEval OrElse Not Integer.TryParse(Protectionvalue, Limit) OrElse Uses > Limit Then Return False
+            Protectionvalue = CStr(Limit - Uses)
+            Return True
         End Function
 
         ''' <summary>

@@ -514,6 +514,12 @@ Namespace C1.Win.C1FlexGrid
             mView.DefaultCellStyle.BackColor = BackColor
         End Sub
 
+        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            ' The view does not move its scroll bars while hidden, so a size set then is laid out now.
+            If Visible Then mView.PerformLayout()
+        End Sub
+
         Private Sub mView_SizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mView.SizeChanged
             ApplyColWidths()
         End Sub

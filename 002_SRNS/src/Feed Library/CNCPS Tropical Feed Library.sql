@@ -2,47 +2,8 @@
 -- program, not taken from any published feed table. A feed library of SRNS as plain SQL text.
 -- install-feed-libraries.sh turns it into the SQLite file "CNCPS Tropical Feed Library.mdb" in
 -- the Feed Library folder under the user's Documents, where the program's OLE DB stand-in
--- (stubs/OleDb.vb) opens it. Table FeedLibrary has the columns frmAddFeeds.vb and frmSheep.5.vb
--- read and write. [Read Only] is a yes/no column; every other value after [IFN] is a number.
+-- (stubs/OleDb.vb) opens it; FeedLibrary.table makes its table first.
 BEGIN TRANSACTION;
-CREATE TABLE FeedLibrary (
-    [Feed Name] TEXT,
-    [Read Only] BIT,
-    [Category] TEXT,
-    [IFN] TEXT,
-    [Cost ($/Ton)] REAL,
-    [Forage (%DM)] REAL,
-    [DM (%AF)] REAL,
-    [NDF (%DM)] REAL,
-    [Lignin (%NDF)] REAL,
-    [CP (%DM)] REAL,
-    [Starch (%NSC)] REAL,
-    [Fat (%DM)] REAL,
-    [Ash (%DM)] REAL,
-    [eNDF (%NDF)] REAL,
-    [Sol-P (%CP)] REAL,
-    [NPN (%Sol-P)] REAL,
-    [NDFIP (%CP)] REAL,
-    [ADFIP (%CP)] REAL,
-    [CHO-A (%/hr)] REAL,
-    [CHO-B1 (%/hr)] REAL,
-    [CHO-B2 (%/hr)] REAL,
-    [Protein-A (%/hr)] REAL,
-    [Protein-B1 (%/hr)] REAL,
-    [Protein-B2 (%/hr)] REAL,
-    [Protein-B3 (%/hr)] REAL,
-    [ID-CHO-A (%)] REAL,
-    [ID-CHO-B1 (%)] REAL,
-    [ID-CHO-B2 (%)] REAL,
-    [ID-Protein-A (%)] REAL,
-    [ID-Protein-B1 (%)] REAL,
-    [ID-Protein-B2 (%)] REAL,
-    [ID-Protein-B3 (%)] REAL,
-    [ID-Fat (%)] REAL,
-    [ID-Ash (%)] REAL,
-    [Ca (%)] REAL,
-    [P (%)] REAL
-);
 -- Columns in the same order as in CNCPS Feed Library.sql.
 INSERT INTO FeedLibrary ([Feed Name], [Read Only], [Category], [IFN], [Cost ($/Ton)], [Forage (%DM)], [DM (%AF)], [NDF (%DM)], [Lignin (%NDF)], [CP (%DM)], [Starch (%NSC)], [Fat (%DM)], [Ash (%DM)], [eNDF (%NDF)], [Sol-P (%CP)], [NPN (%Sol-P)], [NDFIP (%CP)], [ADFIP (%CP)], [CHO-A (%/hr)], [CHO-B1 (%/hr)], [CHO-B2 (%/hr)], [Protein-A (%/hr)], [Protein-B1 (%/hr)], [Protein-B2 (%/hr)], [Protein-B3 (%/hr)], [ID-CHO-A (%)], [ID-CHO-B1 (%)], [ID-CHO-B2 (%)], [ID-Protein-A (%)], [ID-Protein-B1 (%)], [ID-Protein-B2 (%)], [ID-Protein-B3 (%)], [ID-Fat (%)], [ID-Ash (%)], [Ca (%)], [P (%)]) VALUES
 ('Tropical Grass Hay, Late Cut', 1, 'Grass Forage', '1-91-001', 90, 100, 90, 72, 8, 6.5, 5, 1.8, 9, 98, 25, 90, 45, 12, 200, 18, 4, 10000, 120, 7, 0.1, 100, 75, 20, 100, 100, 100, 80, 95, 50, 0.35, 0.18),

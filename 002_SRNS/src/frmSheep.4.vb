@@ -137,6 +137,7 @@ Partial Public Class frmSheep
 
     Private Sub mnuFile_NewSimulation_Click(sender As Object, e As EventArgs) Handles mnuFile_NewSimulation.Click
         CreateDefaultSimulation()
+        SetUpSheep()
         ' A new default simulation is immediately passed to Save As so it gets a file name.
         mnuFile_SaveAs.PerformClick()
     End Sub

@@ -140,6 +140,22 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub NewSimulationSavesAndShowsTheDefaultEwe()
+        EweWithRation()
+        OpenMain()
+        Frm.txtAge.Value = 4
+        Frm.txtBW.Value = 60
+        Dim F = Path.Combine(SimDir, "New Ewe.shp")
+        File.Delete(F)
+        Frm.SaveFileDialog.FileName = F
+        Assert.Empty(Answering(Sub() Frm.mnuFile_NewSimulation.PerformClick()))
+        Dim A = File.ReadAllLines(F)
+        Assert.Equal({"Lactating Ewe", "2", "50"}, A.Take(3))
+        Assert.Equal({"2.0 yr", "50.0 kg"}, {Frm.txtAge.Text, Frm.txtBW.Text})
+        Assert.Empty(Frm.lstFeeds.Items)
+    End Sub
+
+    <Fact>
     Public Sub ConvertToUSWritesACopyWithTheSeparatorsSwapped()
         EweWithRation()
         Sheep.MilkYield = 1.75

@@ -646,6 +646,6 @@ namespace SciFiTextbox
         private const float kg2lb = 2.20462f;
         private const float cm2in = 0.39370078f;
         private const float m2ft = 3.28084f;
-        private const float kph2mph = 0.62150407f;
+        private const float kph2mph = 0.621371f;
     }
 }

@@ -46,7 +46,7 @@ public class SciFiTextboxTests
     [InlineData("m", "ft", 3.28084)]
     [InlineData("cm", "in", 0.3937008)]
     [InlineData("g", "lb", 0.00220462)]
-    [InlineData("kph", "mph", 0.6215041)]
+    [InlineData("kph", "mph", 0.621371)]
     [InlineData("°C", "°F", 1.0)]
     public void MetricUnitsSetsImperialUnitAndFactor(string metric, string imperial, double factor)
     {

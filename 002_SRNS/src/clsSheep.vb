@@ -1378,6 +1378,7 @@ Public Class clsSheep
     If Bact_Urinary_N_Excess < 0 Then Bact_Urinary_N_Excess = 0
 
     Me.FC_RED_Ratio = 0
+    Me.FCRed = Nothing
 
     ' The adjustment runs only on a ruminal N deficit, so FCRed stays unallocated otherwise.
     ' RuminalEscape tests for that.
@@ -2000,7 +2001,7 @@ Public Class clsSheep
 
     'additional maintenance
     Select Case Me.AnimalType
-      Case "Lactating Ewe", "Dry Ewe", "Ram", "Sheep Wether", "Male Lamb", "Female Lamb", _
+      Case "Lactating Ewe", "Dry Ewe", "Ram", "Sheep Wether", _
            "Lactating Does", "Dry Does", "Billy", "Goat Wether"
         ' Adult types get 9% of MEI added as NE. Lambs and kids do not.
         Me.NEm_WO_ColdStress += 0.09 * MEI * 0.644
@@ -2792,8 +2793,8 @@ Public Class clsSheep
         Me.PGrowth = 0.008 * Me.FBWc
     End Select
 
-    If Me.AnimalType = "Lactating Ewe" Or Me.AnimalType = "Dry Ewe" Or _
-    Me.AnimalType = "Lactating Does" Or Me.AnimalType = "Dry Does" Then
+    If (Me.AnimalType = "Lactating Ewe" Or Me.AnimalType = "Dry Ewe" Or _
+    Me.AnimalType = "Lactating Does" Or Me.AnimalType = "Dry Does") And Me.DaysPreg > 0 Then
 
       ' Five or more weeks before lambing means DaysPreg ≤ 112, e.g. (147 - 112) / 7 = 5.
       If Me.WeeksFromLambing >= 5 Then

@@ -163,11 +163,10 @@ Public Class frmSelectLanguageForm
         radTurkish.Text = modSheep.RM.GetString("slTurkish")
     End Sub
     ''' <summary>
-    ''' Only these six buttons raise this handler, so checking Korean, Chinese or Arabic changes
-    ''' neither LanguageSetting nor the captions here. It runs for both the button losing the check
+    ''' Every language button raises this handler. It runs for both the button losing the check
     ''' and the one gaining it.
     ''' </summary>
-    Private Sub radEnglish_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radEnglish.CheckedChanged, radSpanish.CheckedChanged, radItalian.CheckedChanged, radFrench.CheckedChanged, radPortuguese.CheckedChanged, radTurkish.CheckedChanged
+    Private Sub radEnglish_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radEnglish.CheckedChanged, radSpanish.CheckedChanged, radItalian.CheckedChanged, radFrench.CheckedChanged, radKorean.CheckedChanged, radPortuguese.CheckedChanged, radChinese.CheckedChanged, radArabic.CheckedChanged, radTurkish.CheckedChanged
         RetrieveLanguage()
         modSheep.SetRegionalData(modSheep.LanguageSetting)
         SetUp()

@@ -172,8 +172,8 @@ Partial Public Class frmSheep
                     Case Else : dMin = 0 : dMax = 100
                 End Select
 
-                ' A non-numeric entry is refused only when the cell currently holds a number.
-                If IsNumeric(grdFeedData(e.Row, e.Col)) AndAlso Not IsNumeric(s) Then
+                ' A non-numeric entry is refused.
+                If Not IsNumeric(s) Then
                     e.Cancel = True
                     Exit Sub
                 End If

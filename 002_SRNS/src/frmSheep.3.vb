@@ -381,7 +381,7 @@ Partial Public Class frmSheep
 
         ProgressBar.Value = ProgressBar.Value + NumberOfSections
 
-        MilkFromReservesLoss = modSheep.RM.GetString("rpMilkFromFat") & "  " & Format$(modSheep.Sheep.MilkFromReservesLoss, "0.000") & MetricDay
+        MilkFromReservesLoss = modSheep.RM.GetString("rpMilkFromFat") & "  " & Format$(modSheep.Sheep.MilkFromReservesLoss * Increment1, "0.000") & MetricDay
         MilkNPFromProteinLoss = modSheep.RM.GetString("rpMilkNPFromProteinLoss") & "  " & Format$(modSheep.Sheep.MilkProteinFromReservesLoss, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
         ' The infinite case is detected by comparing text. Only a value that CStr prints exactly
         ' as "Infinity" takes this branch; every other value goes through Abs and is rounded to
@@ -400,7 +400,7 @@ Partial Public Class frmSheep
         If InStr(modSheep.Sheep.AnimalType, "Lamb", CompareMethod.Binary) > 0 Or InStr(modSheep.Sheep.AnimalType, "Kid", CompareMethod.Binary) > 0 Then
             LWG = modSheep.RM.GetString("rpLWC") & "  " & Format$(modSheep.Sheep.LWG, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
         Else
-            LWG = modSheep.RM.GetString("rpLWC") & "  " & Format$(modSheep.Sheep.LWG, "0.000") & MetricDay
+            LWG = modSheep.RM.GetString("rpLWC") & "  " & Format$(modSheep.Sheep.LWG * Increment1, "0.000") & MetricDay
         End If
         MPGrowth = modSheep.RM.GetString("rpMPGrLWG") & "  " & Format$(modSheep.Sheep.MPGrowth, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
         NPGrowth = modSheep.RM.GetString("rpNPGrLWG") & "  " & Format$(modSheep.Sheep.NPGrowth, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
@@ -1511,6 +1511,8 @@ Partial Public Class frmSheep
                             CatDesc = modSheep.RM.GetString("fdLegumeForage")
                         Case "Mineral"
                             CatDesc = modSheep.RM.GetString("fdMineral")
+                        Case Else
+                            CatDesc = ""
                     End Select
                     RTFC.Cells((Result), 1).Text = CatDesc
                     RTFC.Cells((Result), 2).Text = XyG.IntRefNum

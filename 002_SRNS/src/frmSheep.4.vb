@@ -81,7 +81,7 @@ Partial Public Class frmSheep
         With SaveFileDialog
             .Title = RM.GetString("savAsMsg1")
             .InitialDirectory = LastDirectory
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then .FileName = ""
         End With
 
         If SaveFileDialog.FileName > "" Then
@@ -104,29 +104,36 @@ Partial Public Class frmSheep
         Dim simFile As FileInfo
 
         ' With AutoOpen set, SRNSFilename is loaded directly and no dialog is shown.
-        If ModSheep.AutoOpen = False Then
-            With OpenFileDialog
-                .Title = RM.GetString("lsMsg1")
-                If LastDirectory = "" Then
-                    LastDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\JALNOVIO\SRNS Files"
+        Try
+            If ModSheep.AutoOpen = False Then
+                With OpenFileDialog
+                    .Title = RM.GetString("lsMsg1")
+                    If LastDirectory = "" Then
+                        LastDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\JALNOVIO\SRNS Files"
+                    End If
+                    .InitialDirectory = LastDirectory
+                    If .ShowDialog() <> DialogResult.OK Then .FileName = ""
+                End With
+                If OpenFileDialog.FileName > "" Then
+                    LoadSimulation(OpenFileDialog.FileName)
+                    simFile = New FileInfo(OpenFileDialog.FileName)
+                    LastDirectory = simFile.DirectoryName
+                    LastSimName = simFile.Name
+                Else
+                    MsgBox(RM.GetString("lsMsg2"), MsgBoxStyle.Information)
                 End If
-                .InitialDirectory = LastDirectory
-                .ShowDialog()
-            End With
-            If OpenFileDialog.FileName > "" Then
-                LoadSimulation(OpenFileDialog.FileName)
-                simFile = New FileInfo(OpenFileDialog.FileName)
+            Else
+                LoadSimulation(SRNSFilename)
+                simFile = New FileInfo(SRNSFilename)
                 LastDirectory = simFile.DirectoryName
                 LastSimName = simFile.Name
-            Else
-                MsgBox(RM.GetString("lsMsg2"), MsgBoxStyle.Information)
             End If
-        Else
-            LoadSimulation(SRNSFilename)
-            simFile = New FileInfo(SRNSFilename)
-            LastDirectory = simFile.DirectoryName
-            LastSimName = simFile.Name
-        End If
+        Catch
+            ' LoadSimulation has put the default ewe in place of the file it could not read.
+            MsgBox(RM.GetString("ldMsg3"), MsgBoxStyle.Information, RM.GetString("ldMsg4"))
+            LastDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\JALNOVIO\SRNS Files"
+            LastSimName = "Default Lactating Ewe.shp"
+        End Try
         LastSimulation = LastDirectory + "\" & LastSimName
         simName = RM.GetString("csdMsg6") & LastSimName
         Text = simName
@@ -589,7 +596,7 @@ Partial Public Class frmSheep
         With OpenFileDialog
             .Title = RM.GetString("mnuEUtoUS")
             .InitialDirectory = LastDirectory
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then .FileName = ""
         End With
         If OpenFileDialog.FileName > "" Then
             ' True selects EU to US conversion and False selects US to EU.
@@ -602,7 +609,7 @@ Partial Public Class frmSheep
         With OpenFileDialog
             .Title = RM.GetString("mnuUStoEU")
             .InitialDirectory = LastDirectory
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then .FileName = ""
         End With
         If OpenFileDialog.FileName > "" Then
             ConvertSimDataFile(OpenFileDialog.FileName, False)

@@ -32,7 +32,12 @@ Partial Public Class frmSheep
         ' on the same library file. It lies under the current user's Documents folder.
         constr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\JALNOVIO\SRNS Files\Feed Library\CNCPS User-Created Feeds.mdb"
         dbconn = New OleDbConnection(constr)
-        dbconn.Open()
+        Try
+            dbconn.Open()
+        Catch ex As Exception
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.OkOnly)
+            Exit Sub
+        End Try
 
         'Search for current FeedName in library to find if it already exists
         Dim strSQL As String, selcmd1 As OleDbCommand, newr As IDataReader
@@ -62,15 +67,25 @@ Partial Public Class frmSheep
         If bFeedAlreadyInDB = False Then
             'Declare the database command variable
             Dim storecmd1 As OleDbCommand
-            ' Only the name, category and IFN are passed as parameters. Every other value is
-            ' written into the SQL text through VB string conversion, which uses the current
-            ' culture's number format.
-            storecmd1 = New OleDbCommand("INSERT INTO FeedLibrary ([Feed Name], [Read Only], [Category], [IFN], [Cost ($/Ton)], [Forage (%DM)], [DM (%AF)], [NDF (%DM)], [Lignin (%NDF)], [CP (%DM)], [Starch (%NSC)], [Fat (%DM)], [Ash (%DM)], [eNDF (%NDF)], [Sol-P (%CP)], [NPN (%Sol-P)], [NDFIP (%CP)], [ADFIP (%CP)], [CHO-A (%/hr)], [CHO-B1 (%/hr)], [CHO-B2 (%/hr)], [Protein-A (%/hr)], [Protein-B1 (%/hr)], [Protein-B2 (%/hr)], [Protein-B3 (%/hr)], [ID-CHO-A (%)], [ID-CHO-B1 (%)], [ID-CHO-B2 (%)], [ID-Protein-A (%)], [ID-Protein-B1 (%)], [ID-Protein-B2 (%)], [ID-Protein-B3 (%)], [ID-Fat (%)], [ID-Ash (%)], [Ca (%)], [P (%)]) VALUES ( ?, 'FALSE', ?, ?, " & thisfeed.Cost & ", " & thisfeed.Forage & ", '" & thisfeed.DM & "', '" & thisfeed.NDF & "', '" & thisfeed.Lignin & "', '" & thisfeed.CP & "', '" & thisfeed.Starch & "', '" & thisfeed.Fat & "', '" & thisfeed.Ash & "', '" & thisfeed.eNDF & "', '" & thisfeed.SolP & "', '" & thisfeed.NPN & "', '" & thisfeed.NDFIP & "', '" & thisfeed.ADFIP & "', '" & thisfeed.CHO_A & "', '" & thisfeed.CHO_B1 & "', '" & thisfeed.CHO_B2 & "', '" & thisfeed.Protein_A & "', '" & thisfeed.Protein_B1 & "', '" & thisfeed.Protein_B2 & "', '" & thisfeed.Protein_B3 & "', '" & thisfeed.ID_CHO_A & "', '" & thisfeed.ID_CHO_B1 & "', '" & thisfeed.ID_CHO_B2 & "', '" & thisfeed.ID_Protein_A & "', '" & thisfeed.ID_Protein_B1 & "', '" & thisfeed.ID_Protein_B2 & "', '" & thisfeed.ID_Protein_B3 & "', '" & thisfeed.ID_Fat & "', '" & thisfeed.ID_Ash & "', '" & thisfeed.Ca & "', '" & thisfeed.P & "')", dbconn)
-            ' These three values bind in order to the three ? placeholders for Feed Name, Category
-            ' and IFN. Adding, removing or reordering either list shifts every value after it.
+            ' Every value is passed as a parameter, so a decimal comma in the culture's number
+            ' format cannot split a number in the SQL text.
+            storecmd1 = New OleDbCommand("INSERT INTO FeedLibrary ([Feed Name], [Read Only], [Category], [IFN], [Cost ($/Ton)], [Forage (%DM)], [DM (%AF)], [NDF (%DM)], [Lignin (%NDF)], [CP (%DM)], [Starch (%NSC)], [Fat (%DM)], [Ash (%DM)], [eNDF (%NDF)], [Sol-P (%CP)], [NPN (%Sol-P)], [NDFIP (%CP)], [ADFIP (%CP)], [CHO-A (%/hr)], [CHO-B1 (%/hr)], [CHO-B2 (%/hr)], [Protein-A (%/hr)], [Protein-B1 (%/hr)], [Protein-B2 (%/hr)], [Protein-B3 (%/hr)], [ID-CHO-A (%)], [ID-CHO-B1 (%)], [ID-CHO-B2 (%)], [ID-Protein-A (%)], [ID-Protein-B1 (%)], [ID-Protein-B2 (%)], [ID-Protein-B3 (%)], [ID-Fat (%)], [ID-Ash (%)], [Ca (%)], [P (%)]) VALUES ( ?, 'FALSE', ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", dbconn)
+            ' These values bind in order to the ? placeholders: Feed Name, Category, IFN, then the
+            ' 32 numbers in column order. Adding, removing or reordering either list shifts every
+            ' value after it.
             storecmd1.Parameters.AddWithValue("@FeedName", If(thisfeed.FeedName, ""))
             storecmd1.Parameters.AddWithValue("@Category", If(thisfeed.Category, ""))
             storecmd1.Parameters.AddWithValue("@IFN", If(thisfeed.IntRefNum, ""))
+            For Each Value As Single In {thisfeed.Cost, thisfeed.Forage, thisfeed.DM, thisfeed.NDF, thisfeed.Lignin, _
+                    thisfeed.CP, thisfeed.Starch, thisfeed.Fat, thisfeed.Ash, thisfeed.eNDF, _
+                    thisfeed.SolP, thisfeed.NPN, thisfeed.NDFIP, thisfeed.ADFIP, thisfeed.CHO_A, _
+                    thisfeed.CHO_B1, thisfeed.CHO_B2, thisfeed.Protein_A, thisfeed.Protein_B1, _
+                    thisfeed.Protein_B2, thisfeed.Protein_B3, thisfeed.ID_CHO_A, _
+                    thisfeed.ID_CHO_B1, thisfeed.ID_CHO_B2, thisfeed.ID_Protein_A, _
+                    thisfeed.ID_Protein_B1, thisfeed.ID_Protein_B2, thisfeed.ID_Protein_B3, _
+                    thisfeed.ID_Fat, thisfeed.ID_Ash, thisfeed.Ca, thisfeed.P}
+                storecmd1.Parameters.AddWithValue("@Value", Value)
+            Next
 
             Try
                 storecmd1.ExecuteNonQuery()
@@ -123,7 +138,12 @@ Partial Public Class frmSheep
 
         'Open connection
         Dim dbconn As New OleDbConnection(constr)
-        dbconn.Open()
+        Try
+            dbconn.Open()
+        Catch ex As Exception
+            MsgBox("Error: " & ex.Message, 0)
+            Exit Sub
+        End Try
 
         'Search for current feedname in library to find if it already exists
         Dim selcmd1 As OleDbCommand, newr As IDataReader, bFeedAlreadyInDB As Boolean

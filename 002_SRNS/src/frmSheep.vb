@@ -358,7 +358,7 @@ Partial Public Class frmSheep
 
       Dim Ht2 As Long = btnRunCalcs.Top - grdRation.Top - grpIntakeScalar.Height - 50
 
-      If Ht < 1.05 * Ht2 - 2 * grdRation.Top Then
+      If 1.05 * Ht < Ht2 - 2 * grdRation.Top Then
         grdRation.Height = CInt(1.05 * Ht)
       Else
         grdRation.Height = CInt(Ht2)
@@ -394,9 +394,10 @@ Partial Public Class frmSheep
           ppvReport.Visible = True
         End If
         RunningComps = False
+      Else
+        ' With AutoRun on and no scaling, the caller has just run the computations.
+        ppvReport.Visible = True
       End If
-
-      ppvReport.Visible = True
 
     End With  'grdRation
 

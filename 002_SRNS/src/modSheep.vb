@@ -46,6 +46,8 @@ Module modSheep
     Sub Main()
         Dim DefaultFilePath As String
 
+        ' RM is needed by the messages below, before the settings name the language.
+        SetRegionalData(LanguageSetting)
         Try
             ' The folder is created first because the default settings file and default simulation
             ' are written beneath it.
@@ -65,8 +67,8 @@ Module modSheep
             SaveDefaultData(DefaultFilePath)
         End Try
 
-        ' Runs after the settings are loaded so that UseRegionalSettings and LanguageSetting from
-        ' the file take effect. RM is Nothing until this call.
+        ' Runs again after the settings are loaded so that UseRegionalSettings and LanguageSetting
+        ' from the file take effect.
         SetRegionalData(LanguageSetting)
         Metric = True
 
@@ -376,7 +378,12 @@ Module modSheep
         ' Only on Yes is the converted file loaded and recorded as the last simulation. On No it
         ' stays on disk and the current simulation remains loaded.
         If MsgBox(RspnsMsg, MsgBoxStyle.Question + MsgBoxStyle.YesNo, RM.GetString("csdMsg5")) = MsgBoxResult.Yes Then
-            LoadSimulation(s)
+            Try
+                LoadSimulation(s)
+            Catch
+                MsgBox(RM.GetString("ldMsg3"), MsgBoxStyle.Information, RM.GetString("ldMsg4"))
+                s = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\JALNOVIO\SRNS Files\Default Lactating Ewe.shp"
+            End Try
             Dim fi As FileInfo = New FileInfo(s)
             LastDirectory = fi.DirectoryName
             LastSimName = fi.Name
@@ -450,7 +457,10 @@ Module modSheep
                 fs.Close()
             End If
         Catch ex As Exception
+            If Not IsNothing(sr) Then sr.Close()
             CreateDefaultSimulation()
+            ' The caller reports the failure.
+            Throw
         End Try
 
     End Sub

@@ -59,9 +59,13 @@ Public Class FeedLibraryTests
     <Fact>
     Public Sub FeedSavedToThePersonalLibraryIsListedThenRemoved()
         EweWithRation()
+        CType(Sheep.Ration(0), clsFeed).Cost = 140.5!
         OpenMain()
         Frm.lstFeeds.SelectedIndex = 0
+        ' Saved where numbers are written with a decimal comma.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Assert.Equal({"Save Feed to Library"}, Answering(Sub() Frm.btnSaveToLib.PerformClick(), "OK"))
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
         Assert.Equal({"88.00", "10.50"}, UserLibraryPreview("Grass Hay"))
 
         Assert.Equal({"Remove from Library: Grass Hay", "Feed Removed"}, Answering(Sub() Frm.btnRemoveFromLib.PerformClick(), "OK", "OK"))

@@ -100,6 +100,23 @@ Public Class MainWindowTests
         Assert.Contains("ME intake:  " & Format(Sheep.MEI, "0.000") & " Mcal/d", Text)
         Assert.Contains("Barley Grain", Text)
         Assert.Equal(Text, Frm.ppvReport.PreviewPane.Text)
+        ' Scaled with AutoRun off, the report of the old amounts is hidden.
+        Frm.nudIntakeScalar.Value = 110
+        Frm.btnSet.PerformClick()
+        Assert.False(Frm.ppvReport.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ImperialReportGivesDailyAmountsInPounds()
+        EweWithRation()
+        Metric = False
+        OpenMain()
+        Frm.tbcInputs.SelectedTab = Frm.tbpRation
+        Frm.btnRunCalcs.PerformClick()
+        Dim Text = Frm.pdocReport.PlainText, LbDay = " " & RM.GetString("unLBSDay")
+        Assert.True(Sheep.MilkFromReservesLoss > 0)
+        Assert.Contains(RM.GetString("rpMilkFromFat") & "  " & Format(Sheep.MilkFromReservesLoss * 2.204622!, "0.000") & LbDay, Text)
+        Assert.Contains(RM.GetString("rpLWC") & "  " & Format(Sheep.LWG * 2.204622!, "0.000") & LbDay, Text)
     End Sub
 
     <Fact>
@@ -137,6 +154,68 @@ Public Class MainWindowTests
         Assert.Equal("Lactating Ewe", Frm.cboAnimalType.Text)
         Assert.Equal("2.100 kg/d", Frm.txtYn.Text)
         Assert.Equal({"Grass Hay", "Barley Grain"}, Frm.lstFeeds.Items.Cast(Of String)())
+    End Sub
+
+    <Fact>
+    Public Sub CancelledFileDialogsSaveLoadAndConvertNothing()
+        EweWithRation()
+        OpenMain()
+        Dim F = Path.Combine(SimDir, "Cancel.shp"), Us = Path.Combine(SimDir, "Cancel (US).shp")
+        File.Delete(F) : File.Delete(Us)
+        Frm.SaveFileDialog.FileName = F
+        Answering(Sub() Frm.mnuFile_SaveAs.PerformClick())
+        Frm.OpenFileDialog.FileName = F
+        Answering(Sub() Frm.mnuFile_LoadSimulation.PerformClick())
+        Frm.txtAge.Value = 4
+
+        ' Each cancelled dialog says that nothing was given and acts on no file.
+        CancelFileDialogs = True
+        Assert.Single(Answering(Sub() Frm.mnuFile_SaveAs.PerformClick(), "OK"))
+        Assert.Equal("2", File.ReadAllLines(F)(1))
+        Assert.Single(Answering(Sub() Frm.mnuFile_LoadSimulation.PerformClick(), "OK"))
+        Assert.Equal("4.0 yr", Frm.txtAge.Text)
+        Assert.Single(Answering(Sub() Frm.mnuTools_Convert_EU_to_US.PerformClick(), "OK"))
+        Assert.False(File.Exists(Us))
+    End Sub
+
+    <Fact>
+    Public Sub CorruptSimulationIsReportedAndTheDefaultEweTakesItsPlace()
+        Dim Bad = Path.Combine(SimDir, "Bad.shp")
+        File.WriteAllLines(Bad, {"Ram", "abc", "60"})
+        ' At the start, as the settings' last simulation.
+        LastSimulation = Bad
+        SaveDefaultData(Path.Combine(SrnsFiles, "SheepDefaultData.dat"))
+        Assert.Equal({RM.GetString("ldMsg4")}, Answering(Sub() LoadDefaultData(), "OK"))
+        Assert.Equal("Default Lactating Ewe.shp", LastSimName)
+
+        ' From the File menu.
+        EweWithRation()
+        OpenMain()
+        Frm.OpenFileDialog.FileName = Bad
+        Assert.Equal({RM.GetString("ldMsg4")}, Answering(Sub() Frm.mnuFile_LoadSimulation.PerformClick(), "OK"))
+        Assert.EndsWith(" Default Lactating Ewe.shp", Frm.Text)
+        Assert.Equal("Lactating Ewe", Frm.cboAnimalType.Text)
+        Assert.Empty(Frm.lstFeeds.Items)
+    End Sub
+
+    <Fact>
+    Public Sub LanguageDialogTakesEveryListedLanguage()
+        Sheep = New clsSheep("Lactating Ewe")
+        OpenMain()
+        Dim Chosen As New List(Of String)
+        Answering(Sub() Frm.mnuTools_Language.PerformClick(), New Action(Of Form)(Sub(F)
+                                                                                      Dim L = DirectCast(F, frmSelectLanguageForm)
+                                                                                      L.chkUseRegionalSettings.Checked = False
+                                                                                      L.radSpanish.Checked = True
+                                                                                      Chosen.Add(LanguageSetting)
+                                                                                      L.radChinese.Checked = True
+                                                                                      Chosen.Add(LanguageSetting)
+                                                                                      L.radKorean.Checked = True
+                                                                                      Chosen.Add(LanguageSetting)
+                                                                                      L.btnOK.PerformClick()
+                                                                                  End Sub))
+        Assert.Equal({"es-ES", "zh-CN", "ko-KR"}, Chosen)
+        Assert.Equal("ko-KR", curCulture.Name)
     End Sub
 
     <Fact>

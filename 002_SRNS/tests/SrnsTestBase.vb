@@ -17,6 +17,7 @@ Public MustInherit Class SrnsTest
     Protected Shared ReadOnly SrnsFiles As String = Path.Combine(Docs, "JALNOVIO", "SRNS Files")
     Protected Shared ReadOnly SimDir As String = Path.Combine(SrnsFiles, "Simulations")
     Protected Frm As frmSheep
+    Protected Shared CancelFileDialogs As Boolean
 
     Protected Sub New()
         ' The tests write the program's files under $HOME: they need a temporary home, as test.sh
@@ -29,6 +30,7 @@ Public MustInherit Class SrnsTest
         ResourceDir = Path.Combine(TestDir.Parent.Parent.Parent.Parent.FullName, "src", "bin", TestDir.Parent.Name, TestDir.Name, "Resources")
         UseRegionalSettings = True
         SetRegionalData(LanguageSetting)
+        CancelFileDialogs = False
         Metric = True : AutoSave = False : AutoRun = False : ShowAdvanced = False
         UseRumDefAdj = True : UseEVGforSheep = False : RunningComps = False : SettingUp = False
         LastDirectory = SimDir : LastSimName = "Test.shp" : LastSimulation = Path.Combine(SimDir, LastSimName)
@@ -72,9 +74,9 @@ Public MustInherit Class SrnsTest
 
     ''' <summary>
     ''' Runs Act and answers the modal windows it opens (under Mono message boxes and file dialogs
-    ''' are forms): a file dialog is cancelled (the code then reads the FileName the test set); any
-    ''' other window gets the next answer, a button's text to press or an Action(Of Form). Returns
-    ''' the captions of those other windows.
+    ''' are forms): a file dialog is accepted with the FileName the test set, or cancelled when
+    ''' CancelFileDialogs is set; any other window gets the next answer, a button's text to press
+    ''' or an Action(Of Form). Returns the captions of those other windows.
     ''' </summary>
     Protected Shared Function Answering(Act As Action, ParamArray Answers() As Object) As List(Of String)
         Dim Seen As New List(Of String), Done As New HashSet(Of Form), Errors As New List(Of String)
@@ -84,7 +86,7 @@ Public MustInherit Class SrnsTest
                                    If Not F.Modal OrElse Not F.Visible OrElse Done.Contains(F) Then Continue For
                                    Done.Add(F)
                                    Try
-                                       Dim A As Object = "Cancel"
+                                       Dim A As Object = If(CancelFileDialogs, "Cancel", CObj(New Action(Of Form)(Sub(D) DirectCast(D.AcceptButton, Button).PerformClick())))
                                        If F.GetType().Name <> "DialogForm" Then
                                            Seen.Add(F.Text)
                                            A = If(Seen.Count <= Answers.Length, Answers(Seen.Count - 1), Nothing)

@@ -86,9 +86,44 @@ Public Class StartTests
             Assert.Equal(3.32, .Total_P, 3)
             Assert.Equal(3.56 - .Ca_Req, .Ca_Balance, 3)
             Assert.Equal(3.32 - .P_Req, .P_Balance, 3)
+            ' An open ewe (DaysPreg 0) has no pregnancy requirement.
+            Assert.Equal({0.0!, 0.0!}, {.CaPreg, .PPreg})
         End With
 
         Sheep.QtyFed(0) = 0.0! : Sheep.QtyFed(1) = 0.0!
         Assert.False(Sheep.RunComputations())
+    End Sub
+
+    <Fact>
+    Public Sub ARunAfterARuminalNDeficitGivesWhatAFreshAnimalGives()
+        Sheep = New clsSheep("Dry Ewe")
+        Sheep.AddFeedToRation(Feed("Straw", "Grass Forage", 90, 3, 75, 0.2, 0.1), 1.0!)
+        Assert.True(Sheep.RunComputations())
+        Assert.True(Sheep.FC_RED_Ratio > 0)
+        ' Enough protein to end the deficit, on a larger ration.
+        Sheep.AddFeedToRation(Feed("Soybean Meal", "Protein Concentrate", 89, 50, 15, 0.3, 0.7), 0.5!)
+        Assert.True(Sheep.RunComputations())
+        Assert.Equal(0.0!, Sheep.FC_RED_Ratio)
+        Dim Escaped = Sheep.TotalRECB2
+
+        Sheep = New clsSheep("Dry Ewe")
+        Sheep.AddFeedToRation(Feed("Straw", "Grass Forage", 90, 3, 75, 0.2, 0.1), 1.0!)
+        Sheep.AddFeedToRation(Feed("Soybean Meal", "Protein Concentrate", 89, 50, 15, 0.3, 0.7), 0.5!)
+        Assert.True(Sheep.RunComputations())
+        Assert.Equal(Sheep.TotalRECB2, Escaped)
+    End Sub
+
+    <Fact>
+    Public Sub MaintenanceAddsNinePercentOfTheIntakeForAdultsButNotForLambs()
+        For Each Kind In {"Dry Ewe", "Male Lamb"}
+            Sheep = New clsSheep(Kind)
+            Sheep.AddFeedToRation(Feed("Grass Hay", "Grass Forage", 88, 10.5, 63, 0.42, 0.24), 0.8!)
+            Assert.True(Sheep.RunComputations())
+            With Sheep
+                ' The base maintenance of sheep (a1 = 0.06214), as EnergyRequirements sums it.
+                Dim Base = .SBW ^ 0.75 * 0.06214 * Math.Exp(-0.03 * .Age) * .MaintenanceScale * .TemperatureAdjustment + .NEmact + .NEmhs + .UreaCost * 0.644
+                Assert.Equal(Base + If(Kind = "Dry Ewe", 0.09 * .MEI * 0.644, 0), .NEm_WO_ColdStress, 3)
+            End With
+        Next
     End Sub
 End Class

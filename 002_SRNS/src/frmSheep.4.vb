@@ -121,6 +121,8 @@ Partial Public Class frmSheep
                     LastSimName = simFile.Name
                 Else
                     MsgBox(RM.GetString("lsMsg2"), MsgBoxStyle.Information)
+                    ' Nothing was loaded, so the inputs on screen stay as they are.
+                    Exit Sub
                 End If
             Else
                 LoadSimulation(SRNSFilename)

@@ -172,8 +172,9 @@ Public Class MainWindowTests
         CancelFileDialogs = True
         Assert.Single(Answering(Sub() Frm.mnuFile_SaveAs.PerformClick(), "OK"))
         Assert.Equal("2", File.ReadAllLines(F)(1))
+        Frm.txtAge.Value = 5
         Assert.Single(Answering(Sub() Frm.mnuFile_LoadSimulation.PerformClick(), "OK"))
-        Assert.Equal("4.0 yr", Frm.txtAge.Text)
+        Assert.Equal("5.0 yr", Frm.txtAge.Text)
         Assert.Single(Answering(Sub() Frm.mnuTools_Convert_EU_to_US.PerformClick(), "OK"))
         Assert.False(File.Exists(Us))
     End Sub

@@ -25,6 +25,10 @@ Public Class FeedLibraryTests
                          Assert.Contains("Beet Pulp, Dried", A.lstByProductFeeds.Items.Cast(Of String))
                          Assert.Contains("Sheep Pellet, 16% CP", A.lstCommercialFeeds.Items.Cast(Of String))
                          Assert.Contains("Limestone, Ground", A.lstMinerals.Items.Cast(Of String))
+                         ' Clearing the only selection hides the preview.
+                         A.lstGrassForages.SetSelected(0, True)
+                         A.lstGrassForages.SetSelected(0, False)
+                         Assert.False(A.grdFeedData.Visible)
                          A.cboFeedLibrary.Text = "CNCPS Tropical Feed Library"
                          Assert.Contains("Cassava Root Meal", A.lstEnergyConcentrates.Items.Cast(Of String))
                          Assert.DoesNotContain("Cereal Grain, Ground", A.lstEnergyConcentrates.Items.Cast(Of String))

@@ -1,7 +1,7 @@
 ' Stand-in for the outside print document and print preview library that SRNS uses to build and
 ' show its nutrition report (namespaces C1.C1Preview and C1.Win.C1Preview). This is a stand-in
-' written from the SRNS callers (frmSheep.3.vb SetUpReport, frmSheep.2.designer.vb); it has only
-' the members they use.
+' written from the SRNS callers (frmSheep.Report.vb SetUpReport, frmSheep.Layout.designer.vb); it
+' has only the members they use.
 '
 ' The document keeps what the code puts in it, in order: inline text, blocks (text or tables) and
 ' page breaks, plus the page header and footer. It shows them as plain text: the header, then the

@@ -1,7 +1,8 @@
 ' Stand-in for the OLE DB data classes of System.Data.OleDb (OleDbConnection, OleDbCommand,
 ' OleDbDataAdapter, OleDbCommandBuilder) as used with the Access (Jet OLE DB) engine.
-' This is a stand-in written from the SRNS callers (frmAddFeeds.vb and frmSheep.5.vb); it has
-' only the members they use, and it hands the work to SQLite through Mono.Data.Sqlite.
+' This is a stand-in written from the SRNS callers (frmAddFeeds.vb and
+' frmSheep.FeedLibraryAndTools.vb); it has only the members they use, and it hands the work to
+' SQLite through Mono.Data.Sqlite.
 '
 ' The classes stand in the global namespace, which Visual Basic searches before a file's
 ' "Imports System.Data.OleDb", so the callers bind to them unchanged.

@@ -1,6 +1,7 @@
 ' Stand-in for the outside web update library WebUpdate (class clsWebUpdate).
 ' This is a stand-in written from the SRNS callers (modSheep.vb Sub Main, frmAbout.vb Update
-' button, frmSheep.5.vb Tools > Check for update); it has only the members they use.
+' button, frmSheep.FeedLibraryAndTools.vb Tools > Check for update); it has only the members
+' they use.
 '
 ' The update information file (url & updatefile) is plain text, one item a line:
 '   line 1: the newest version, "major.minor.build.revision" (e.g. 2.1.0.5; major.minor and

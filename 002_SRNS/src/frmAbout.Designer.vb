@@ -27,14 +27,14 @@ Partial Class frmAbout
         Me.lblVersion = New System.Windows.Forms.Label()
         Me.btnOK = New System.Windows.Forms.Button()
         Me.Button1 = New System.Windows.Forms.Button()
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
-        Me.Button2 = New System.Windows.Forms.Button()
-        Me.Button3 = New System.Windows.Forms.Button()
+        Me.picLogo = New System.Windows.Forms.PictureBox()
+        Me.btnWebsite = New System.Windows.Forms.Button()
+        Me.btnUpdate = New System.Windows.Forms.Button()
         Me.lblCopyright = New System.Windows.Forms.Label()
-        Me.Button4 = New System.Windows.Forms.Button()
+        Me.btnSysInfo = New System.Windows.Forms.Button()
         Me.lblDisclaimer = New System.Windows.Forms.TextBox()
         Me.lblTrademark = New System.Windows.Forms.TextBox()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picLogo, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'lblTitle
@@ -81,42 +81,42 @@ Partial Class frmAbout
         Me.Button1.Text = "Register"
         Me.Button1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'PictureBox1
+        'picLogo
         '
-        Me.PictureBox1.BackColor = System.Drawing.Color.Transparent
-        Me.PictureBox1.Image = My.Resources.Resources.SRNS_256
-        Me.PictureBox1.Location = New System.Drawing.Point(13, 13)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(222, 196)
-        Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
-        Me.PictureBox1.TabIndex = 6
-        Me.PictureBox1.TabStop = False
+        Me.picLogo.BackColor = System.Drawing.Color.Transparent
+        Me.picLogo.Image = My.Resources.Resources.SRNS_256
+        Me.picLogo.Location = New System.Drawing.Point(13, 13)
+        Me.picLogo.Name = "picLogo"
+        Me.picLogo.Size = New System.Drawing.Size(222, 196)
+        Me.picLogo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.picLogo.TabIndex = 6
+        Me.picLogo.TabStop = False
         '
-        'Button2
+        'btnWebsite
         '
-        Me.Button2.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
-        Me.Button2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button2.Image = My.Resources.Resources.wi0064_32
-        Me.Button2.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.Button2.Location = New System.Drawing.Point(156, 479)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(130, 50)
-        Me.Button2.TabIndex = 2
-        Me.Button2.Text = "Website"
-        Me.Button2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.btnWebsite.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.btnWebsite.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnWebsite.Image = My.Resources.Resources.wi0064_32
+        Me.btnWebsite.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnWebsite.Location = New System.Drawing.Point(156, 479)
+        Me.btnWebsite.Name = "btnWebsite"
+        Me.btnWebsite.Size = New System.Drawing.Size(130, 50)
+        Me.btnWebsite.TabIndex = 2
+        Me.btnWebsite.Text = "Website"
+        Me.btnWebsite.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'Button3
+        'btnUpdate
         '
-        Me.Button3.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
-        Me.Button3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button3.Image = My.Resources.Resources.ni0107_32
-        Me.Button3.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.Button3.Location = New System.Drawing.Point(13, 479)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(130, 50)
-        Me.Button3.TabIndex = 1
-        Me.Button3.Text = "Update"
-        Me.Button3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.btnUpdate.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.btnUpdate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnUpdate.Image = My.Resources.Resources.ni0107_32
+        Me.btnUpdate.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnUpdate.Location = New System.Drawing.Point(13, 479)
+        Me.btnUpdate.Name = "btnUpdate"
+        Me.btnUpdate.Size = New System.Drawing.Size(130, 50)
+        Me.btnUpdate.TabIndex = 1
+        Me.btnUpdate.Text = "Update"
+        Me.btnUpdate.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'lblCopyright
         '
@@ -128,17 +128,17 @@ Partial Class frmAbout
         Me.lblCopyright.TabIndex = 9
         Me.lblCopyright.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'Button4
+        'btnSysInfo
         '
-        Me.Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button4.Image = My.Resources.Resources.wi0007_32
-        Me.Button4.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.Button4.Location = New System.Drawing.Point(299, 479)
-        Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(130, 50)
-        Me.Button4.TabIndex = 3
-        Me.Button4.Text = "SysInfo"
-        Me.Button4.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.btnSysInfo.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnSysInfo.Image = My.Resources.Resources.wi0007_32
+        Me.btnSysInfo.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnSysInfo.Location = New System.Drawing.Point(299, 479)
+        Me.btnSysInfo.Name = "btnSysInfo"
+        Me.btnSysInfo.Size = New System.Drawing.Size(130, 50)
+        Me.btnSysInfo.TabIndex = 3
+        Me.btnSysInfo.Text = "SysInfo"
+        Me.btnSysInfo.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'lblDisclaimer
         '
@@ -169,11 +169,11 @@ Partial Class frmAbout
         Me.AutoScaleBaseSize = New System.Drawing.Size(8, 19)
         Me.ClientSize = New System.Drawing.Size(746, 544)
         Me.Controls.Add(Me.lblDisclaimer)
-        Me.Controls.Add(Me.Button4)
+        Me.Controls.Add(Me.btnSysInfo)
         Me.Controls.Add(Me.lblCopyright)
-        Me.Controls.Add(Me.Button3)
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.PictureBox1)
+        Me.Controls.Add(Me.btnUpdate)
+        Me.Controls.Add(Me.btnWebsite)
+        Me.Controls.Add(Me.picLogo)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.btnOK)
         Me.Controls.Add(Me.lblVersion)
@@ -187,18 +187,18 @@ Partial Class frmAbout
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Small Ruminant Nutrition System"
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picLogo, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
 
     Friend WithEvents Button1 As Button
-    Friend WithEvents PictureBox1 As PictureBox
-    Friend WithEvents Button2 As Button
-    Friend WithEvents Button3 As Button
+    Friend WithEvents picLogo As PictureBox
+    Friend WithEvents btnWebsite As Button
+    Friend WithEvents btnUpdate As Button
     Friend WithEvents lblCopyright As Label
-    Friend WithEvents Button4 As Button
+    Friend WithEvents btnSysInfo As Button
     Friend WithEvents lblDisclaimer As TextBox
     Friend WithEvents lblTrademark As TextBox
 End Class

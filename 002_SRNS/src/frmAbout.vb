@@ -11,17 +11,14 @@ Public Class frmAbout
 
     Private FormOpacity As Single = 1.0
 
-    ''' <summary>
-    ''' frmAbout_Load
-    ''' </summary>
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         lblTitle.Text = RM.GetString("abTitle")
         lblVersion.Text = RM.GetString("abVersion") & " " & Major & "." & Minor & "." & Build & "." & Revision
 
-        Button3.Text = RM.GetString("abUpdate")
-        Button2.Text = RM.GetString("abWebsite")
-        Button4.Text = RM.GetString("abSysInfo")
+        btnUpdate.Text = RM.GetString("abUpdate")
+        btnWebsite.Text = RM.GetString("abWebsite")
+        btnSysInfo.Text = RM.GetString("abSysInfo")
         Button1.Text = RM.GetString("abRegister")
         btnOK.Text = RM.GetString("abReturn")
 
@@ -45,14 +42,11 @@ Public Class frmAbout
         Dim x As Integer = oRandom.Next(0, 100)
 
         If x >= 50 Then
-            PictureBox1.Image.RotateFlip(RotateFlipType.RotateNoneFlipX)
+            picLogo.Image.RotateFlip(RotateFlipType.RotateNoneFlipX)
         End If
 
     End Sub
 
-    ''' <summary>
-    ''' btnOK_Click
-    ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Me.Close()
     End Sub
@@ -93,7 +87,7 @@ Public Class frmAbout
         End If
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+    Private Sub btnWebsite_Click(sender As Object, e As EventArgs) Handles btnWebsite.Click
         Try
             Process.Start("https://www.vendor.example/srns.html")
         Catch ex As Exception
@@ -101,7 +95,7 @@ Public Class frmAbout
         End Try
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
+    Private Sub btnUpdate_Click(sender As Object, e As EventArgs) Handles btnUpdate.Click
         Dim c As clsWebUpdate = New clsWebUpdate
         Dim blnResult As Boolean
 
@@ -166,7 +160,7 @@ exitthis:
 
         c = Nothing
     End Sub
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+    Private Sub btnSysInfo_Click(sender As Object, e As EventArgs) Handles btnSysInfo.Click
         Try
             If System.IO.File.Exists(Environment.SystemDirectory & "\msinfo32.exe") Then
                 Dim sPrg As String

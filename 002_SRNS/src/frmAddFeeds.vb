@@ -658,7 +658,7 @@ Public Class frmAddFeeds
     ''' One handler serves all eight lists. With MultiSimple, each click toggles an item, then the
     ''' library is queried again and the preview grid is rebuilt.
     ''' </summary>
-    Private Sub lstGrassForages_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstGrassForages.SelectedIndexChanged, lstGrainForages.SelectedIndexChanged, lstLegumeForages.SelectedIndexChanged, lstEnergyConcentrates.SelectedIndexChanged, lstCommercialFeeds.SelectedIndexChanged, lstMinerals.SelectedIndexChanged, lstByProductFeeds.SelectedIndexChanged, lstProteinConcentrates.SelectedIndexChanged
+    Private Sub lstFeedCategory_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstGrassForages.SelectedIndexChanged, lstGrainForages.SelectedIndexChanged, lstLegumeForages.SelectedIndexChanged, lstEnergyConcentrates.SelectedIndexChanged, lstCommercialFeeds.SelectedIndexChanged, lstMinerals.SelectedIndexChanged, lstByProductFeeds.SelectedIndexChanged, lstProteinConcentrates.SelectedIndexChanged
         ShowFeeds(SelectedFeeds)
     End Sub
 End Class

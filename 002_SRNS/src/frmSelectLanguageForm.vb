@@ -1,6 +1,6 @@
 Public Class frmSelectLanguageForm
     Private OKButtonClicked As Boolean = False
-    Private Sub frmSelectLanguage_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSelectLanguageForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         grpLanguage.Enabled = True
 
         Select Case modSheep.UseRegionalSettings
@@ -166,7 +166,7 @@ Public Class frmSelectLanguageForm
     ''' Every language button raises this handler. It runs for both the button losing the check
     ''' and the one gaining it.
     ''' </summary>
-    Private Sub radEnglish_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radEnglish.CheckedChanged, radSpanish.CheckedChanged, radItalian.CheckedChanged, radFrench.CheckedChanged, radKorean.CheckedChanged, radPortuguese.CheckedChanged, radChinese.CheckedChanged, radArabic.CheckedChanged, radTurkish.CheckedChanged
+    Private Sub radLanguage_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radEnglish.CheckedChanged, radSpanish.CheckedChanged, radItalian.CheckedChanged, radFrench.CheckedChanged, radKorean.CheckedChanged, radPortuguese.CheckedChanged, radChinese.CheckedChanged, radArabic.CheckedChanged, radTurkish.CheckedChanged
         RetrieveLanguage()
         modSheep.SetRegionalData(modSheep.LanguageSetting)
         SetUp()

@@ -243,7 +243,7 @@ Partial Public Class frmSheep
     End Sub
 #End Region
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+    Private Sub mnuTools_CheckUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTools_CheckUpdate.Click
         Dim upd As New WebUpdate.clsWebUpdate
         upd.url = "https://updates.example/download/" 'The path on the webserver that contains the update info
         upd.updatefile = "update.txt" 'The name of the file containing the update info
@@ -326,7 +326,7 @@ Partial Public Class frmSheep
         upd = Nothing
     End Sub
 
-    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+    Private Sub mnuHelp_QuickHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp_QuickHelp.Click
         ' The path is built from the executable's folder, so it does not depend on the working
         ' directory.
         Dim fileName As String = System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\manual\srns_quick_help.pdf"

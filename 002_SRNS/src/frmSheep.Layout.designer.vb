@@ -27,14 +27,14 @@ Partial Class frmSheep
         Me.mnuTools_AdvancedOptions = New System.Windows.Forms.MenuItem()
         Me.mnuSep5 = New System.Windows.Forms.MenuItem()
         Me.mnuTools_Language = New System.Windows.Forms.MenuItem()
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem()
+        Me.mnuSep6 = New System.Windows.Forms.MenuItem()
         Me.mnuTools_Convert_EU_to_US = New System.Windows.Forms.MenuItem()
         Me.mnuTools_Convert_US_to_EU = New System.Windows.Forms.MenuItem()
-        Me.mnuSep6 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem()
-        Me.mnuTools_About = New System.Windows.Forms.MenuItem()
+        Me.mnuSep7 = New System.Windows.Forms.MenuItem()
+        Me.mnuTools_CheckUpdate = New System.Windows.Forms.MenuItem()
+        Me.mnuHelp = New System.Windows.Forms.MenuItem()
+        Me.mnuHelp_QuickHelp = New System.Windows.Forms.MenuItem()
+        Me.mnuHelp_About = New System.Windows.Forms.MenuItem()
         Me.tbcInputs = New System.Windows.Forms.TabControl()
         Me.tbpInputs = New System.Windows.Forms.TabPage()
         Me.panInp2 = New System.Windows.Forms.Panel()
@@ -58,11 +58,11 @@ Partial Class frmSheep
         Me.ChkEVGforSheep = New System.Windows.Forms.CheckBox()
         Me.chkUseRumDefAdj = New System.Windows.Forms.CheckBox()
         Me.grpFOM = New System.Windows.Forms.GroupBox()
-        Me.GroupBox2 = New System.Windows.Forms.GroupBox()
+        Me.grpRecycledNMode = New System.Windows.Forms.GroupBox()
         Me.radNone = New System.Windows.Forms.RadioButton()
         Me.radEisemannTedeschi = New System.Windows.Forms.RadioButton()
         Me.radNRC1985 = New System.Windows.Forms.RadioButton()
-        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.grpFOMMode = New System.Windows.Forms.GroupBox()
         Me.radCNCPS = New System.Windows.Forms.RadioButton()
         Me.radDMI = New System.Windows.Forms.RadioButton()
         Me.radIDM = New System.Windows.Forms.RadioButton()
@@ -109,7 +109,7 @@ Partial Class frmSheep
         Me.cboAnimalType = New System.Windows.Forms.ComboBox()
         Me.lblAnimalType = New System.Windows.Forms.Label()
         Me.tbpRation = New System.Windows.Forms.TabPage()
-        Me.Panel4 = New System.Windows.Forms.Panel()
+        Me.panReport = New System.Windows.Forms.Panel()
         Me.ppvReport = New C1.Win.C1Preview.C1PrintPreviewControl()
         Me.pdocReport = New C1.C1Preview.C1PrintDocument()
         Me.Splitter8 = New System.Windows.Forms.Splitter()
@@ -130,11 +130,11 @@ Partial Class frmSheep
         Me.panInp5.SuspendLayout()
         Me.panInp3.SuspendLayout()
         Me.grpFOM.SuspendLayout()
-        Me.GroupBox2.SuspendLayout()
-        Me.GroupBox1.SuspendLayout()
+        Me.grpRecycledNMode.SuspendLayout()
+        Me.grpFOMMode.SuspendLayout()
         Me.panInp1.SuspendLayout()
         Me.tbpRation.SuspendLayout()
-        Me.Panel4.SuspendLayout()
+        Me.panReport.SuspendLayout()
         CType(Me.ppvReport, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ppvReport.PreviewPane, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ppvReport.SuspendLayout()
@@ -158,7 +158,7 @@ Partial Class frmSheep
         '
         'mnuMain
         '
-        Me.mnuMain.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFile, Me.mnuTools, Me.MenuItem3})
+        Me.mnuMain.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFile, Me.mnuTools, Me.mnuHelp})
         '
         'mnuFile
         '
@@ -222,7 +222,7 @@ Partial Class frmSheep
         'mnuTools
         '
         Me.mnuTools.Index = 1
-        Me.mnuTools.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuTools_AutoRun, Me.mnuTools_AdvancedOptions, Me.mnuSep5, Me.mnuTools_Language, Me.MenuItem2, Me.mnuTools_Convert_EU_to_US, Me.mnuTools_Convert_US_to_EU, Me.mnuSep6, Me.MenuItem1})
+        Me.mnuTools.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuTools_AutoRun, Me.mnuTools_AdvancedOptions, Me.mnuSep5, Me.mnuTools_Language, Me.mnuSep6, Me.mnuTools_Convert_EU_to_US, Me.mnuTools_Convert_US_to_EU, Me.mnuSep7, Me.mnuTools_CheckUpdate})
         Me.mnuTools.Text = "Tools"
         '
         'mnuTools_AutoRun
@@ -245,10 +245,10 @@ Partial Class frmSheep
         Me.mnuTools_Language.Index = 3
         Me.mnuTools_Language.Text = "Select Language"
         '
-        'MenuItem2
+        'mnuSep6
         '
-        Me.MenuItem2.Index = 4
-        Me.MenuItem2.Text = "-"
+        Me.mnuSep6.Index = 4
+        Me.mnuSep6.Text = "-"
         '
         'mnuTools_Convert_EU_to_US
         '
@@ -260,31 +260,31 @@ Partial Class frmSheep
         Me.mnuTools_Convert_US_to_EU.Index = 6
         Me.mnuTools_Convert_US_to_EU.Text = "Convert US Data File to EU Format"
         '
-        'mnuSep6
+        'mnuSep7
         '
-        Me.mnuSep6.Index = 7
-        Me.mnuSep6.Text = "-"
+        Me.mnuSep7.Index = 7
+        Me.mnuSep7.Text = "-"
         '
-        'MenuItem1
+        'mnuTools_CheckUpdate
         '
-        Me.MenuItem1.Index = 8
-        Me.MenuItem1.Text = "Check for update"
+        Me.mnuTools_CheckUpdate.Index = 8
+        Me.mnuTools_CheckUpdate.Text = "Check for update"
         '
-        'MenuItem3
+        'mnuHelp
         '
-        Me.MenuItem3.Index = 2
-        Me.MenuItem3.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem4, Me.mnuTools_About})
-        Me.MenuItem3.Text = "Help"
+        Me.mnuHelp.Index = 2
+        Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelp_QuickHelp, Me.mnuHelp_About})
+        Me.mnuHelp.Text = "Help"
         '
-        'MenuItem4
+        'mnuHelp_QuickHelp
         '
-        Me.MenuItem4.Index = 0
-        Me.MenuItem4.Text = "Quick help"
+        Me.mnuHelp_QuickHelp.Index = 0
+        Me.mnuHelp_QuickHelp.Text = "Quick help"
         '
-        'mnuTools_About
+        'mnuHelp_About
         '
-        Me.mnuTools_About.Index = 1
-        Me.mnuTools_About.Text = "About SRNS"
+        Me.mnuHelp_About.Index = 1
+        Me.mnuHelp_About.Text = "About SRNS"
         '
         'tbcInputs
         '
@@ -566,8 +566,8 @@ Partial Class frmSheep
         '
         'grpFOM
         '
-        Me.grpFOM.Controls.Add(Me.GroupBox2)
-        Me.grpFOM.Controls.Add(Me.GroupBox1)
+        Me.grpFOM.Controls.Add(Me.grpRecycledNMode)
+        Me.grpFOM.Controls.Add(Me.grpFOMMode)
         Me.grpFOM.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.grpFOM.ForeColor = System.Drawing.Color.Blue
         Me.grpFOM.Location = New System.Drawing.Point(8, 625)
@@ -577,17 +577,17 @@ Partial Class frmSheep
         Me.grpFOM.TabStop = False
         Me.grpFOM.Text = "Fecal Output Methodology && Recycled N"
         '
-        'GroupBox2
+        'grpRecycledNMode
         '
-        Me.GroupBox2.Controls.Add(Me.radNone)
-        Me.GroupBox2.Controls.Add(Me.radEisemannTedeschi)
-        Me.GroupBox2.Controls.Add(Me.radNRC1985)
-        Me.GroupBox2.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.GroupBox2.Location = New System.Drawing.Point(163, 25)
-        Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Size = New System.Drawing.Size(171, 120)
-        Me.GroupBox2.TabIndex = 13
-        Me.GroupBox2.TabStop = False
+        Me.grpRecycledNMode.Controls.Add(Me.radNone)
+        Me.grpRecycledNMode.Controls.Add(Me.radEisemannTedeschi)
+        Me.grpRecycledNMode.Controls.Add(Me.radNRC1985)
+        Me.grpRecycledNMode.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.grpRecycledNMode.Location = New System.Drawing.Point(163, 25)
+        Me.grpRecycledNMode.Name = "grpRecycledNMode"
+        Me.grpRecycledNMode.Size = New System.Drawing.Size(171, 120)
+        Me.grpRecycledNMode.TabIndex = 13
+        Me.grpRecycledNMode.TabStop = False
         '
         'radNone
         '
@@ -618,17 +618,17 @@ Partial Class frmSheep
         Me.radNRC1985.TabStop = True
         Me.radNRC1985.Text = "NRC (1985)"
         '
-        'GroupBox1
+        'grpFOMMode
         '
-        Me.GroupBox1.Controls.Add(Me.radCNCPS)
-        Me.GroupBox1.Controls.Add(Me.radDMI)
-        Me.GroupBox1.Controls.Add(Me.radIDM)
-        Me.GroupBox1.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.GroupBox1.Location = New System.Drawing.Point(10, 25)
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Size = New System.Drawing.Size(140, 120)
-        Me.GroupBox1.TabIndex = 11
-        Me.GroupBox1.TabStop = False
+        Me.grpFOMMode.Controls.Add(Me.radCNCPS)
+        Me.grpFOMMode.Controls.Add(Me.radDMI)
+        Me.grpFOMMode.Controls.Add(Me.radIDM)
+        Me.grpFOMMode.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.grpFOMMode.Location = New System.Drawing.Point(10, 25)
+        Me.grpFOMMode.Name = "grpFOMMode"
+        Me.grpFOMMode.Size = New System.Drawing.Size(140, 120)
+        Me.grpFOMMode.TabIndex = 11
+        Me.grpFOMMode.TabStop = False
         '
         'radCNCPS
         '
@@ -1262,7 +1262,7 @@ Partial Class frmSheep
         '
         'tbpRation
         '
-        Me.tbpRation.Controls.Add(Me.Panel4)
+        Me.tbpRation.Controls.Add(Me.panReport)
         Me.tbpRation.Controls.Add(Me.Splitter8)
         Me.tbpRation.Controls.Add(Me.panGrid)
         Me.tbpRation.Location = New System.Drawing.Point(4, 25)
@@ -1272,15 +1272,15 @@ Partial Class frmSheep
         Me.tbpRation.Text = "Ration && Report"
         Me.tbpRation.Visible = False
         '
-        'Panel4
+        'panReport
         '
-        Me.Panel4.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.Panel4.Controls.Add(Me.ppvReport)
-        Me.Panel4.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Panel4.Location = New System.Drawing.Point(464, 0)
-        Me.Panel4.Name = "Panel4"
-        Me.Panel4.Size = New System.Drawing.Size(742, 877)
-        Me.Panel4.TabIndex = 2
+        Me.panReport.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.panReport.Controls.Add(Me.ppvReport)
+        Me.panReport.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.panReport.Location = New System.Drawing.Point(464, 0)
+        Me.panReport.Name = "panReport"
+        Me.panReport.Size = New System.Drawing.Size(742, 877)
+        Me.panReport.TabIndex = 2
         '
         'ppvReport
         '
@@ -1418,12 +1418,12 @@ Partial Class frmSheep
         Me.panInp3.ResumeLayout(False)
         Me.panInp3.PerformLayout()
         Me.grpFOM.ResumeLayout(False)
-        Me.GroupBox2.ResumeLayout(False)
-        Me.GroupBox1.ResumeLayout(False)
+        Me.grpRecycledNMode.ResumeLayout(False)
+        Me.grpFOMMode.ResumeLayout(False)
         Me.panInp1.ResumeLayout(False)
         Me.panInp1.PerformLayout()
         Me.tbpRation.ResumeLayout(False)
-        Me.Panel4.ResumeLayout(False)
+        Me.panReport.ResumeLayout(False)
         CType(Me.ppvReport.PreviewPane, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ppvReport, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ppvReport.ResumeLayout(False)

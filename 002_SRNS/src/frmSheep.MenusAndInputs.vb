@@ -105,7 +105,7 @@ Partial Public Class frmSheep
 
         ' With AutoOpen set, SRNSFilename is loaded directly and no dialog is shown.
         Try
-            If ModSheep.AutoOpen = False Then
+            If modSheep.AutoOpen = False Then
                 With OpenFileDialog
                     .Title = RM.GetString("lsMsg1")
                     If LastDirectory = "" Then
@@ -577,7 +577,7 @@ Partial Public Class frmSheep
         End If
     End Sub
 
-    Private Sub mnuTools_About_Click(sender As Object, e As EventArgs) Handles mnuTools_About.Click
+    Private Sub mnuHelp_About_Click(sender As Object, e As EventArgs) Handles mnuHelp_About.Click
         Dim aboutForm As frmAbout
 
         aboutForm = New frmAbout

@@ -38,18 +38,18 @@ Partial Class frmSheep
     Friend WithEvents chkUseRumDefAdj As System.Windows.Forms.CheckBox
     Friend WithEvents mnuTools As System.Windows.Forms.MenuItem
     Friend WithEvents mnuTools_AutoRun As System.Windows.Forms.MenuItem
-    Friend WithEvents mnuTools_About As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelp_About As System.Windows.Forms.MenuItem
     Friend WithEvents btnRunCalcs As System.Windows.Forms.Button
     Friend WithEvents mnuSep4 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuSep5 As System.Windows.Forms.MenuItem
-    Friend WithEvents mnuSep6 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSep7 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuTools_Convert_EU_to_US As System.Windows.Forms.MenuItem
     Friend WithEvents mnuTools_Convert_US_to_EU As System.Windows.Forms.MenuItem
     Friend WithEvents lblSRW2 As System.Windows.Forms.Label
     Friend WithEvents btnSaveToLib As System.Windows.Forms.Button
     Friend WithEvents btnRemoveFromLib As System.Windows.Forms.Button
     Friend WithEvents mnuTools_Language As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSep6 As System.Windows.Forms.MenuItem
     Friend WithEvents lblFeedsCollection As System.Windows.Forms.Label
     Friend WithEvents grpIntakeScalar As System.Windows.Forms.GroupBox
     Friend WithEvents btnReset As System.Windows.Forms.Button
@@ -65,20 +65,20 @@ Partial Class frmSheep
     Friend WithEvents mnuSep1 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuSep2 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuSep3 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTools_CheckUpdate As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelp_QuickHelp As System.Windows.Forms.MenuItem
     Friend WithEvents panInp2 As System.Windows.Forms.Panel
     Friend WithEvents panInp3 As System.Windows.Forms.Panel
     Friend WithEvents panInp4 As System.Windows.Forms.Panel
     Friend WithEvents panInp5 As System.Windows.Forms.Panel
-    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents panReport As System.Windows.Forms.Panel
     Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
     Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
     Friend WithEvents Splitter3 As System.Windows.Forms.Splitter
     Friend WithEvents Splitter8 As System.Windows.Forms.Splitter
-    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
-    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents grpFOMMode As System.Windows.Forms.GroupBox
+    Friend WithEvents grpRecycledNMode As System.Windows.Forms.GroupBox
     Friend WithEvents radNone As System.Windows.Forms.RadioButton
     Friend WithEvents radNRC1985 As System.Windows.Forms.RadioButton
     Friend WithEvents radEisemannTedeschi As System.Windows.Forms.RadioButton

@@ -458,10 +458,10 @@ Partial Public Class frmSheep
     mnuTools_Language.Text = RM.GetString("mnuLanguage")
     mnuTools_Convert_EU_to_US.Text = RM.GetString("mnuEUtoUS")
     mnuTools_Convert_US_to_EU.Text = RM.GetString("mnuUStoEU")
-    MenuItem1.Text = RM.GetString("mnuCheckUpdate")
-    MenuItem3.Text = RM.GetString("mnuHelp")
-    MenuItem4.Text = RM.GetString("mnuQuickHelp")
-    mnuTools_About.Text = RM.GetString("mnuAbout")
+    mnuTools_CheckUpdate.Text = RM.GetString("mnuCheckUpdate")
+    mnuHelp.Text = RM.GetString("mnuHelp")
+    mnuHelp_QuickHelp.Text = RM.GetString("mnuQuickHelp")
+    mnuHelp_About.Text = RM.GetString("mnuAbout")
 
     ' The type is selected first, because its handler re-expresses the age box in months or years
     ' and shows the inputs that apply to the type. The age value is set after it.

@@ -10,7 +10,7 @@ namespace SciFiTextbox
     {
         public SciFiTextbox()
         {
-            this.KeyPress += ScifiTextbox_KeyPress;
+            this.KeyPress += SciFiTextbox_KeyPress;
             this.Enter += SciFiTextbox_Enter;
             this.Leave += SciFiTextbox_Leave;
 
@@ -62,7 +62,7 @@ namespace SciFiTextbox
                     _Value = value;
                     // Only the exact, case-sensitive string "°C" selects the temperature path; any
                     // other unit is scaled by Factor instead.
-                    if (Operators.CompareString(MetricUnits, Strings.ChrW(176) + "C", false) != 0)
+                    if (MetricUnits != "°C")
                     {
 
                         if (!Metric)
@@ -83,11 +83,11 @@ namespace SciFiTextbox
                         {
                             // Temperature uses an offset rather than a factor, so Factor is not
                             // used here. For example, 25 °C shows as 1.8 * 25 + 32 = 77 °F.
-                            Text = Strings.Format(1.8 * _Value + 32, NumFormat) + " " + Strings.ChrW(176) + "F";
+                            Text = Strings.Format(1.8 * _Value + 32, NumFormat) + " °F";
                         }
                         else
                         {
-                            Text = Strings.Format(_Value, NumFormat) + " " + Strings.ChrW(176) + "C";
+                            Text = Strings.Format(_Value, NumFormat) + " °C";
                         }
                     }
                 }
@@ -100,8 +100,7 @@ namespace SciFiTextbox
         {
             get
             {
-                var ret = _Metric;
-                return ret;
+                return _Metric;
             }
             set
             {
@@ -109,7 +108,7 @@ namespace SciFiTextbox
                 // whatever the user has typed.
                 if (value != _Metric)
                 {
-                    if (Operators.CompareString(MetricUnits, Strings.ChrW(176) + "C", false) != 0) // it's not a temperature
+                    if (MetricUnits != "°C") // it's not a temperature
                     {
                         if (value == false)
                         {
@@ -127,11 +126,11 @@ namespace SciFiTextbox
                     {
                         if (value == false)
                         {
-                            Text = Strings.Format(1.8 * Value + 32, NumFormat) + " " + Strings.ChrW(176) + "F";
+                            Text = Strings.Format(1.8 * Value + 32, NumFormat) + " °F";
                         }
                         else
                         {
-                            Text = Strings.Format(Value, NumFormat) + " " + Strings.ChrW(176) + "C";
+                            Text = Strings.Format(Value, NumFormat) + " °C";
                         }
                         _Metric = value;
                     }
@@ -145,8 +144,7 @@ namespace SciFiTextbox
         {
             get
             {
-                var ret = _MetricUnits;
-                return ret;
+                return _MetricUnits;
             }
             set
             {
@@ -161,7 +159,7 @@ namespace SciFiTextbox
                 else
                 {
                     // Matching is case-insensitive here, so "KG" and "kg" both map to lb.
-                    switch (value.ToLower() ?? "")
+                    switch (value.ToLower())
                     {
                         case "":
                             {
@@ -173,42 +171,42 @@ namespace SciFiTextbox
                         case "kg":
                             {
                                 EnglishUnits = "lb";
-                                Factor = (float)(kg2lb); // convert kg to lb
+                                Factor = kg2lb; // convert kg to lb
                                 break;
                             }
 
                         case "kg/d":
                             {
                                 EnglishUnits = "lb/d";
-                                Factor = (float)(kg2lb); // convert kg to lb
+                                Factor = kg2lb; // convert kg to lb
                                 break;
                             }
 
                         case "m":
                             {
                                 EnglishUnits = "ft";
-                                Factor = (float)(m2ft); // convert m to ft
+                                Factor = m2ft; // convert m to ft
                                 break;
                             }
 
                         case "m/d":
                             {
                                 EnglishUnits = "ft/d";
-                                Factor = (float)(m2ft); // convert m to ft
+                                Factor = m2ft; // convert m to ft
                                 break;
                             }
 
                         case "cm":
                             {
                                 EnglishUnits = "in";
-                                Factor = (float)(cm2in); // convert cm to in
+                                Factor = cm2in; // convert cm to in
                                 break;
                             }
 
                         case "cm/d":
                             {
                                 EnglishUnits = "in/d";
-                                Factor = (float)(cm2in); // convert cm to in
+                                Factor = cm2in; // convert cm to in
                                 break;
                             }
 
@@ -229,13 +227,13 @@ namespace SciFiTextbox
                         case "kph":
                             {
                                 EnglishUnits = "mph";
-                                Factor = (float)(kph2mph); // convert kph to mph
+                                Factor = kph2mph; // convert kph to mph
                                 break;
                             }
 
                         case "°c":
                             {
-                                EnglishUnits = Strings.ChrW(176) + "F";
+                                EnglishUnits = "°F";
                                 Factor = 1;
                                 break;
                             }
@@ -252,7 +250,7 @@ namespace SciFiTextbox
 
                 // The switch above lowercases the unit, but this test compares exactly against
                 // "°C".
-                if (Operators.CompareString(value, Strings.ChrW(176) + "C", false) != 0) // it's not a temperature
+                if (value != "°C") // it's not a temperature
                 {
                     if (_Metric == false)
                     {
@@ -267,11 +265,11 @@ namespace SciFiTextbox
                 {
                     if (_Metric == false)
                     {
-                        Text = Strings.Format(1.8 * Value + 32, NumFormat) + " " + Strings.ChrW(176) + "F";
+                        Text = Strings.Format(1.8 * Value + 32, NumFormat) + " °F";
                     }
                     else
                     {
-                        Text = Strings.Format(Value, NumFormat) + " " + Strings.ChrW(176) + "C";
+                        Text = Strings.Format(Value, NumFormat) + " °C";
                     }
                 }
             }
@@ -284,8 +282,7 @@ namespace SciFiTextbox
         {
             get
             {
-                var ret = _EnglishUnits;
-                return ret;
+                return _EnglishUnits;
             }
             set
             {
@@ -298,8 +295,7 @@ namespace SciFiTextbox
         {
             get
             {
-                var ret = _Factor;
-                return ret;
+                return _Factor;
             }
             set
             {
@@ -321,13 +317,12 @@ namespace SciFiTextbox
         {
             get
             {
-                var ret = _NumFormat;
-                return ret;
+                return _NumFormat;
             }
             set
             {
                 // Only the seven fixed-decimal patterns are accepted.
-                switch (value ?? "")
+                switch (value)
                 {
                     case "0":
                     case "0.0":
@@ -338,7 +333,7 @@ namespace SciFiTextbox
                     case "0.000000":
                         {
                             _NumFormat = value;
-                            if (Operators.CompareString(MetricUnits, "°C", false) != 0)
+                            if (MetricUnits != "°C")
                             {
                                 if (Metric == false)
                                 {
@@ -353,11 +348,11 @@ namespace SciFiTextbox
                             {
                                 if (Metric == false)
                                 {
-                                    Text = Strings.Format(1.8 * Value + 32, _NumFormat) + " " + Strings.ChrW(176) + "F";
+                                    Text = Strings.Format(1.8 * Value + 32, _NumFormat) + " °F";
                                 }
                                 else
                                 {
-                                    Text = Strings.Format(Value, _NumFormat) + " " + Strings.ChrW(176) + "C";
+                                    Text = Strings.Format(Value, _NumFormat) + " °C";
                                 }
                             }
 
@@ -381,8 +376,7 @@ namespace SciFiTextbox
         {
             get
             {
-                var ret = _minValue;
-                return ret;
+                return _minValue;
             }
             set
             {
@@ -402,8 +396,7 @@ namespace SciFiTextbox
         {
             get
             {
-                var ret = _maxValue;
-                return ret;
+                return _maxValue;
             }
             set
             {
@@ -416,27 +409,24 @@ namespace SciFiTextbox
                 }
             }
         }
-        private void ScifiTextbox_KeyPress(object sender, KeyPressEventArgs e)
+        private void SciFiTextbox_KeyPress(object sender, KeyPressEventArgs e)
         {
             // Setting KeyAscii to 0 marks the key as rejected; the Handled flag is set from it at
             // the end.
             int KeyAscii = Strings.Asc(e.KeyChar);
             switch (KeyAscii)
             {
-                case 8            // BACKSPACE
-         :
+                case 8: // BACKSPACE
                     {
                         break;
                     }
 
-                case 13            // ENTER 
-         :
+                case 13: // ENTER
                     {
                         break;
                     }
 
-                case 44            // COMMA
-         :
+                case 44: // COMMA
                     {
                         // The comma is checked only against the current Text, so it is allowed
                         // once per entry.
@@ -448,8 +438,7 @@ namespace SciFiTextbox
                         break;
                     }
 
-                case 45            // NEGATIVE SIGN
-         :
+                case 45: // NEGATIVE SIGN
                     {
                         // A minus sign is allowed only when negatives are in range, none is
                         // present yet, and the caret is at the start.
@@ -470,11 +459,10 @@ namespace SciFiTextbox
                         break;
                     }
 
-                case 46            // PERIOD
-         :
+                case 46: // PERIOD
                     {
                         // A format of "0" has no decimals, so the period is refused.
-                        if (Operators.CompareString(NumFormat, "0", false) == 0)
+                        if (NumFormat == "0")
                         {
                             KeyAscii = 0;
                         }
@@ -486,8 +474,7 @@ namespace SciFiTextbox
                         break;
                     }
 
-                case 48 // DIGITS 0-9
-        :
+                case 48: // DIGITS 0-9
                 case 49:
                 case 50:
                 case 51:
@@ -534,7 +521,7 @@ namespace SciFiTextbox
             {
                 Text = Strings.Format(Value, NumFormat);
             }
-            else if (Operators.CompareString(MetricUnits, Strings.ChrW(176) + "C", false) == 0)
+            else if (MetricUnits == "°C")
             {
                 Text = Strings.Format(1.8 * Value + 32, NumFormat);
             }
@@ -563,7 +550,7 @@ namespace SciFiTextbox
                     Conversion = Factor;
                     OtherUnits = EnglishUnits;
                 }
-                if (Operators.CompareString(MetricUnits, Strings.ChrW(176) + "C", false) != 0) // not a temperature code
+                if (MetricUnits != "°C") // not a temperature code
                 {
                     // In imperial mode the limits are scaled into displayed units so they can be
                     // compared with what the user typed.
@@ -641,7 +628,7 @@ namespace SciFiTextbox
 
         /// <summary>
         /// These constants are floats, so Factor carries single precision. The gram factor is
-        /// written inline at line 311.
+        /// written inline in MetricUnits.
         /// </summary>
         private const float kg2lb = 2.20462f;
         private const float cm2in = 0.39370078f;

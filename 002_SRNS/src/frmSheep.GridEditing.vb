@@ -24,7 +24,7 @@ Partial Public Class frmSheep
         ElseIf InStr(LastSimulation, "Default Lactating Ewe") > 0 Then
             Dim result As MsgBoxResult
 
-            result = MsgBox(RM.GetString("savMsg1") & "'Default Lactating Ewe'." & Chr(13) & Chr(10) & RM.GetString("savMsg2"), MsgBoxStyle.YesNoCancel, RM.GetString("savMsg3"))
+            result = MsgBox(RM.GetString("savMsg1") & "'Default Lactating Ewe'." & vbCrLf & RM.GetString("savMsg2"), MsgBoxStyle.YesNoCancel, RM.GetString("savMsg3"))
             If result = MsgBoxResult.Yes Then
                 mnuFile_SaveAs.PerformClick()
             ElseIf result = MsgBoxResult.No Then
@@ -74,13 +74,13 @@ Partial Public Class frmSheep
 
     Private Sub grdFeedData_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles grdFeedData.ValidateEdit
         Dim s As String
-        Dim SMO As String
+        Dim OldFeedName As String
         Dim ValidFeed As Boolean
         Dim i As Integer
         Dim TempFeed As clsFeed
-        Dim QtyFed As clsFeed
+        Dim RenamedFeed As clsFeed
         Dim Indx As Integer
-        Dim TotQtyFed As Single
+        Dim RenamedFeedQty As Single
 
         ' Renaming a feed removes it, re-adds it and rebuilds the grid, which can raise this event
         ' again. Any validation during that window is cancelled.
@@ -93,13 +93,13 @@ Partial Public Class frmSheep
         ' Row 0 holds the feed name.
         If e.Row = 0 Then
             s = grdFeedData.Editor.Text
-            SMO = grdFeedData(e.Row, e.Col)
+            OldFeedName = grdFeedData(e.Row, e.Col)
             ValidFeed = False
-            QtyFed = New clsFeed
+            RenamedFeed = New clsFeed
             TempFeed = New clsFeed
 
             ' An unchanged name is cancelled so the feed is not removed and re-added for nothing.
-            If s = SMO Then
+            If s = OldFeedName Then
                 e.Cancel = True
                 Exit Sub
             End If
@@ -120,9 +120,9 @@ Partial Public Class frmSheep
 
                 Indx = -1
                 For i = 0 To Sheep.Ration.Count - 1
-                    QtyFed = Sheep.Ration(i)
+                    RenamedFeed = Sheep.Ration(i)
 
-                    If Trim(QtyFed.FeedName) = Trim(SMO) Then
+                    If Trim(RenamedFeed.FeedName) = Trim(OldFeedName) Then
                         Indx = i
                         Exit For
                     End If
@@ -132,11 +132,11 @@ Partial Public Class frmSheep
                 ' so ration order and amount survive the rename. If no feed matches the old name,
                 ' the ration is left unchanged.
                 If Indx >= 0 Then
-                    QtyFed = Sheep.Ration(Indx)
-                    TotQtyFed = Sheep.QtyFed(Indx)
-                    Sheep.RemoveFeedFromRation(QtyFed)
-                    QtyFed.FeedName = s
-                    Sheep.AddFeedToRation(QtyFed, TotQtyFed, Indx)
+                    RenamedFeed = Sheep.Ration(Indx)
+                    RenamedFeedQty = Sheep.QtyFed(Indx)
+                    Sheep.RemoveFeedFromRation(RenamedFeed)
+                    RenamedFeed.FeedName = s
+                    Sheep.AddFeedToRation(RenamedFeed, RenamedFeedQty, Indx)
 
                     SetUpFeeds(Indx)
                 End If
@@ -144,17 +144,17 @@ Partial Public Class frmSheep
                 EditingFeedName = False
             End If
         Else
-            Dim SMO2 As String
+            Dim RowLabel As String
             Dim dVal, dMax, dMin As Single
 
-            SMO2 = grdFeedData(e.Row, 0)
+            RowLabel = grdFeedData(e.Row, 0)
             s = grdFeedData.Editor.Text
 
             ' Rows 1 and 2 skip the numeric range check.
             If e.Row <> 1 And e.Row <> 2 Then
                 ' The first matching Case wins, so a label listed in more than one Case takes the
                 ' earlier range. Unlisted labels get 0 to 100.
-                Select Case SMO2
+                Select Case RowLabel
                     Case RM.GetString("fdCost") : dMin = 0 : dMax = 10000
                     Case RM.GetString("fdForage"), RM.GetString("fdDM"), RM.GetString("fdNDF"), _
                          RM.GetString("fdLignin"), RM.GetString("fdCP"), RM.GetString("fdStarch"), _
@@ -193,11 +193,11 @@ Partial Public Class frmSheep
     End Sub
 
     Private Sub grdFeedData_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdFeedData.AfterEdit
-        Dim SMO, c, Header As String
+        Dim RowLabel, c, Header As String
         Dim TempFeed As New clsFeed
         Dim i, Indx As Integer
 
-        SMO = grdFeedData(e.Row, 0)
+        RowLabel = grdFeedData(e.Row, 0)
         c = grdFeedData(e.Row, e.Col)
         ' The feed shown is identified by the name in the header cell, not by row or column index.
         Header = grdFeedData(0, 1)
@@ -209,7 +209,7 @@ Partial Public Class frmSheep
 
         TempFeed = Sheep.Ration(Indx)
 
-        Select Case SMO
+        Select Case RowLabel
             Case RM.GetString("fdCategory")
                 Dim Category As String = ""
                 ' Localized display text is mapped back to fixed English category names, so the

@@ -45,18 +45,18 @@ Partial Public Class frmSheep
     ''' </summary>
     Private Sub radSBW_CheckedChanged(sender As Object, e As EventArgs) Handles radSBW.CheckedChanged
         If radSBW.Checked Then
-            txtBW.Value = CSng(Sheep.SBW)
+            txtBW.Value = Sheep.SBW
         Else
-            txtBW.Value = CSng(Sheep.FBW)
+            txtBW.Value = Sheep.FBW
         End If
 
     End Sub
 
     Private Sub radFBW_CheckedChanged(sender As Object, e As EventArgs) Handles radFBW.CheckedChanged
         If radSBW.Checked Then
-            txtBW.Value = CSng(Sheep.SBW)
+            txtBW.Value = Sheep.SBW
         Else
-            txtBW.Value = CSng(Sheep.FBW)
+            txtBW.Value = Sheep.FBW
         End If
     End Sub
 
@@ -71,7 +71,6 @@ Partial Public Class frmSheep
     End Sub
 
     Private Sub mnuFile_SaveAs_Click(sender As Object, e As EventArgs) Handles mnuFile_SaveAs.Click
-        Dim simName As String
         Dim simFile As FileInfo
 
         ' Form inputs are copied into Sheep before the dialog, so the saved file holds what is on
@@ -95,12 +94,10 @@ Partial Public Class frmSheep
         End If
         ' The title is reset even when the dialog is cancelled, using the last known simulation
         ' name.
-        simName = RM.GetString("csdMsg6") & LastSimName
-        Text = simName
+        Text = RM.GetString("csdMsg6") & LastSimName
     End Sub
 
     Private Sub mnuFile_LoadSimulation_Click(sender As Object, e As EventArgs) Handles mnuFile_LoadSimulation.Click
-        Dim simName As String
         Dim simFile As FileInfo
 
         ' With AutoOpen set, SRNSFilename is loaded directly and no dialog is shown.
@@ -137,8 +134,7 @@ Partial Public Class frmSheep
             LastSimName = "Default Lactating Ewe.shp"
         End Try
         LastSimulation = LastDirectory + "\" & LastSimName
-        simName = RM.GetString("csdMsg6") & LastSimName
-        Text = simName
+        Text = RM.GetString("csdMsg6") & LastSimName
         ' Pending messages are processed so the new title appears before the inputs are rebuilt.
         Application.DoEvents()
         SetUpSheep()

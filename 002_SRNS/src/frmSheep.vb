@@ -31,20 +31,20 @@ Partial Public Class frmSheep
 
       .Item(I, 0) = RM.GetString("fdCategory")
       Dim J As Integer
-      Dim Temp1 As String = ""
+      Dim CategoryText As String = ""
       ' The case strings must match the stored category text exactly, spelling included. Any other
       ' value leaves the cell empty.
       Select Case F.Category
-        Case "Grass Forage" : Temp1 = RM.GetString("fdGrassForage")
-        Case "Grain Type Forage" : Temp1 = RM.GetString("fdGrainForage")
-        Case "Legume Forage" : Temp1 = RM.GetString("fdLegumeForage")
-        Case "Energy Concentrate" : Temp1 = RM.GetString("fdEnergyConc")
-        Case "Protein Concentrate" : Temp1 = RM.GetString("fdProteinConc")
-        Case "By-Product Feed" : Temp1 = RM.GetString("fdByProduct")
-        Case "Commercial Feed" : Temp1 = RM.GetString("fdCommercial")
-        Case "Mineral" : Temp1 = RM.GetString("fdMineral")
+        Case "Grass Forage" : CategoryText = RM.GetString("fdGrassForage")
+        Case "Grain Type Forage" : CategoryText = RM.GetString("fdGrainForage")
+        Case "Legume Forage" : CategoryText = RM.GetString("fdLegumeForage")
+        Case "Energy Concentrate" : CategoryText = RM.GetString("fdEnergyConc")
+        Case "Protein Concentrate" : CategoryText = RM.GetString("fdProteinConc")
+        Case "By-Product Feed" : CategoryText = RM.GetString("fdByProduct")
+        Case "Commercial Feed" : CategoryText = RM.GetString("fdCommercial")
+        Case "Mineral" : CategoryText = RM.GetString("fdMineral")
       End Select
-      .Item(I, 1) = Temp1
+      .Item(I, 1) = CategoryText
       I += 1
 
       .Item(I, 0) = RM.GetString("fdIFN")
@@ -280,8 +280,8 @@ Partial Public Class frmSheep
   Public Sub SetUpRation(Optional ByVal Scalar As Single = 1.0!)
     Dim F As New clsFeed
     Dim I As Integer
-    Dim Temp1 As Single
-    Dim Temp2 As Single
+    Dim FeedDMFed As Single
+    Dim FeedAsFed As Single
     Dim DMFed As Single = 0.0!
     Dim AsFed As Single = 0.0!
 
@@ -308,11 +308,11 @@ Partial Public Class frmSheep
       ' Total dry matter has to be summed before the rows are filled, because each row's share
       ' divides by it.
       For I = 0 To Sheep.FeedCount - 1
-        Temp1 = Sheep.QtyFed(I) * Scalar
-        DMFed = DMFed + Temp1
+        FeedDMFed = Sheep.QtyFed(I) * Scalar
+        DMFed = DMFed + FeedDMFed
         ' When Scalar is not 1, the scaled amount is written back into Sheep.QtyFed, so the change
         ' persists. Calling again with 1.1 scales 2.0 kg to 2.2 and then to 2.42.
-        If Scalar <> 1.0! Then Sheep.QtyFed(I) = Temp1
+        If Scalar <> 1.0! Then Sheep.QtyFed(I) = FeedDMFed
       Next I
 
       I = 0
@@ -320,17 +320,17 @@ Partial Public Class frmSheep
       ' QtyFed.
       For Each F In Sheep.Ration
         I += 1
-        Temp1 = CSng(Sheep.QtyFed(I - 1))
+        FeedDMFed = CSng(Sheep.QtyFed(I - 1))
         ' As-fed is dry matter divided by the dry-matter fraction. For example, 0.9 kg DM at 90%
         ' DM gives 1.0 kg as fed.
-        Temp2 = Temp1 / (F.DM / 100)
-        AsFed += Temp2
+        FeedAsFed = FeedDMFed / (F.DM / 100)
+        AsFed += FeedAsFed
         .Item(I, 0) = F.FeedName
-        .Item(I, 1) = Format(Temp1, "0.000")
-        .Item(I, 2) = Format(Temp2, "0.000")
+        .Item(I, 1) = Format(FeedDMFed, "0.000")
+        .Item(I, 2) = Format(FeedAsFed, "0.000")
         ' The share is this feed's dry matter over the total. For example, 0.9 of 1.8 kg shows
         ' 50.00%. If every amount is zero, the Single division gives a non-finite value.
-        .Item(I, 3) = Format(Temp1 / DMFed, "Percent")
+        .Item(I, 3) = Format(FeedDMFed / DMFed, "Percent")
       Next F
 
       ' This skips the blank row to reach the totals row at index NF + 2, which holds only when

@@ -13,10 +13,10 @@ Partial Public Class frmSheep
     ''' it again rebuilds the report from scratch.
     ''' </summary>
     Public Sub SetUpReport()
-        Dim NumberOfSections As Single
-        Dim Increment As Single
-        Dim Increment1 As Single
-        Dim Increment2 As Single
+        Dim ProgressStep As Single
+        Dim WeightFactor As Single
+        Dim DailyWeightFactor As Single
+        Dim PerWeightFactor As Single
         Dim MetricUnit As String
         Dim MetricDay As String
         Dim MbwUnit As String
@@ -27,39 +27,39 @@ Partial Public Class frmSheep
         ' layout with a ration, makes 28 updates: 28 × 3 = 84. The requirement layout makes 27
         ' updates, reaching 81. Without a ration there are 10 updates, reaching 30. The bar is set
         ' to 100 at the end, so its Maximum must be at least 100.
-        NumberOfSections = 3.0!
+        ProgressStep = 3.0!
         ' All three factors start at 1, so metric values print unchanged. Only the imperial branch
         ' replaces them.
-        Increment = 1.0!
-        Increment1 = 1.0!
-        Increment2 = 1.0!
+        WeightFactor = 1.0!
+        DailyWeightFactor = 1.0!
+        PerWeightFactor = 1.0!
         If modSheep.Metric Then
             MetricUnit = " " & modSheep.RM.GetString("unKG")
             MetricDay = " " & modSheep.RM.GetString("unKGDay")
             MbwUnit = " " & modSheep.RM.GetString("unMcalKG")
         Else
             MetricUnit = " " & modSheep.RM.GetString("unLBS")
-            ' Increment converts plain weights. Increment1 holds the same factor but is applied to
-            ' per-day quantities. For example, 50 kg × 2.204622 = 110.23 lb.
-            Increment = 2.204622 'This is the number of pounds in a kilogram
+            ' WeightFactor converts plain weights. DailyWeightFactor holds the same factor but is
+            ' applied to per-day quantities. For example, 50 kg × 2.204622 = 110.23 lb.
+            WeightFactor = 2.204622 'This is the number of pounds in a kilogram
             MetricDay = " " & modSheep.RM.GetString("unLBSDay")
-            Increment1 = 2.204622 'This is the number of pounds in a kilogram
+            DailyWeightFactor = 2.204622 'This is the number of pounds in a kilogram
             MbwUnit = " " & modSheep.RM.GetString("unMcalLB")
-            Increment2 = 0.45359 'This is the number of kilograms in a pound
+            PerWeightFactor = 0.45359 'This is the number of kilograms in a pound
         End If
 
         ' These strings are all built before the document is opened so that the tables can reuse
-        ' them. Several of them, such as WoolDepth, Year, BCS and VDist, land in different table
-        ' columns depending on the animal type.
+        ' them. Several of them, such as WoolDepth, WoolProduction, BCS and VDist, land in different
+        ' table columns depending on the animal type.
         Dim FileLocation As String 'holds the Location of the current file
-        Dim FileName As String 'holds the file description
+        Dim AnimalTypeLine As String 'holds the animal type line
         Dim Age As String 'Age of the animal
         Dim FBW As String 'Final body weight
         Dim SBW As String 'Shrunk body weight
         Dim SRW As String 'Standard reference weight
         Dim WoolDepth As String 'Wool depth
         Dim BCS As String 'Body condition score
-        Dim Year As String 'Wool production per year
+        Dim WoolProduction As String 'Wool production per year
         Dim Tc As String 'Current Temperature
         Dim Tp As String 'Previous Temperature
         Dim Wind As String 'Wind speed
@@ -176,13 +176,13 @@ Partial Public Class frmSheep
         Dim j As Integer
 
         'Set title block and headers and footers
-        ProgressBar.Value = ProgressBar.Value + NumberOfSections
+        ProgressBar.Value = ProgressBar.Value + ProgressStep
         ' This drops the last four characters, whatever they are. For example, "Ewe01.mdl" becomes
         ' "Ewe01". LastSimName needs at least four characters, because Left raises an error for a
         ' negative length.
         FileLocation = Microsoft.VisualBasic.Left(modSheep.LastSimName, Len(modSheep.LastSimName) - 4) 'truncates off the .mdl at the end of the file name
 
-        FileName = modSheep.RM.GetString("mnAnimalType") & ":  " & Me.cboAnimalType.Text
+        AnimalTypeLine = modSheep.RM.GetString("mnAnimalType") & ":  " & Me.cboAnimalType.Text
 
         ' Lambs and kids show their age in months. Age is held in years, so it is multiplied by 12
         ' and rounded to a whole number. For example, 0.25 years prints as 3. The match is a
@@ -192,15 +192,15 @@ Partial Public Class frmSheep
         Else
             Age = modSheep.RM.GetString("mnAge") & ":  " & Format$(modSheep.Sheep.Age, "0") & " " & modSheep.RM.GetString("unYR")
         End If
-        ' Weights are scaled by Increment, so the number and MetricUnit always switch together.
+        ' Weights are scaled by WeightFactor, so the number and MetricUnit always switch together.
         ' FBW keeps two decimals, while SBW and SRW are rounded to whole units.
-        FBW = modSheep.RM.GetString("rpFBW") & "  " & Format$(modSheep.Sheep.FBW * Increment, "0.00") & MetricUnit
-        SBW = modSheep.RM.GetString("rpSBW") & "  " & Format$(modSheep.Sheep.SBW * Increment, "0") & MetricUnit
-        SRW = modSheep.RM.GetString("rpSRW") & "  " & Format$(modSheep.Sheep.SRWat25 * Increment, "0") & MetricUnit
+        FBW = modSheep.RM.GetString("rpFBW") & "  " & Format$(modSheep.Sheep.FBW * WeightFactor, "0.00") & MetricUnit
+        SBW = modSheep.RM.GetString("rpSBW") & "  " & Format$(modSheep.Sheep.SBW * WeightFactor, "0") & MetricUnit
+        SRW = modSheep.RM.GetString("rpSRW") & "  " & Format$(modSheep.Sheep.SRWat25 * WeightFactor, "0") & MetricUnit
         WoolDepth = modSheep.RM.GetString("mnWoolDepth") & ":  " & Format$(modSheep.Sheep.ReferenceThermalLength, "0") & modSheep.RM.GetString("unMM")
-        Year = modSheep.RM.GetString("mnWoolProduction") & ":  " & Format$(modSheep.Sheep.Wool, "0") & " " & modSheep.RM.GetString("unKGYr")
+        WoolProduction = modSheep.RM.GetString("mnWoolProduction") & ":  " & Format$(modSheep.Sheep.Wool, "0") & " " & modSheep.RM.GetString("unKGYr")
 
-        ProgressBar.Value = ProgressBar.Value + NumberOfSections
+        ProgressBar.Value = ProgressBar.Value + ProgressStep
         Tc = modSheep.RM.GetString("mnTemp") & ":  " & Format$(modSheep.Sheep.AmbientTemperature, "0.0") & " " & modSheep.RM.GetString("unDegC")
         Tp = modSheep.RM.GetString("mnPrevTemp") & ":  " & Format$(modSheep.Sheep.BaselineTemperature, "0.0") & " " & modSheep.RM.GetString("unDegC")
         Wind = modSheep.RM.GetString("mnWind") & ":  " & Format$(modSheep.Sheep.Wind, "0.0") & " " & modSheep.RM.GetString("unKPH")
@@ -217,19 +217,19 @@ Partial Public Class frmSheep
 
         ' This value is scaled by the same weight factor as the body weights, so it prints in kg
         ' or lb with MetricUnit.
-        Wc = modSheep.RM.GetString("mnLambBW") & ":  " & Format$(modSheep.Sheep.FoetusCount * Increment, "0.00") & MetricUnit
-        ' Per-day quantities use Increment1 together with MetricDay, so the figure and its unit
+        Wc = modSheep.RM.GetString("mnLambBW") & ":  " & Format$(modSheep.Sheep.FoetusCount * WeightFactor, "0.00") & MetricUnit
+        ' Per-day quantities use DailyWeightFactor together with MetricDay, so the figure and its unit
         ' change together.
-        Yn = modSheep.RM.GetString("rpMilkYield") & "  " & Format$(modSheep.Sheep.MilkYield * Increment1, "0.000") & MetricDay
+        Yn = modSheep.RM.GetString("rpMilkYield") & "  " & Format$(modSheep.Sheep.MilkYield * DailyWeightFactor, "0.000") & MetricDay
         PQ = modSheep.RM.GetString("rpMilkFat") & "  " & Format$(modSheep.Sheep.MilkFatPercent, "Fixed") & modSheep.RM.GetString("unPercent")
         PP = modSheep.RM.GetString("rpMilkProtein") & "  " & Format$(modSheep.Sheep.MilkProteinPercent, "Fixed") & modSheep.RM.GetString("unPercent")
         ' Predicted and actual intake use the same factor and unit, so they can be compared
         ' directly in the diet table.
-        PredDMI = modSheep.RM.GetString("rpPredDMI") & "  " & Format$(modSheep.Sheep.PredDMI * Increment1, "Fixed") & MetricDay
-        DMI = modSheep.RM.GetString("rpDMI") & "  " & Format$(modSheep.Sheep.DMI * Increment1, "Fixed") & MetricDay
+        PredDMI = modSheep.RM.GetString("rpPredDMI") & "  " & Format$(modSheep.Sheep.PredDMI * DailyWeightFactor, "Fixed") & MetricDay
+        DMI = modSheep.RM.GetString("rpDMI") & "  " & Format$(modSheep.Sheep.DMI * DailyWeightFactor, "Fixed") & MetricDay
 
 
-        ProgressBar.Value = ProgressBar.Value + NumberOfSections
+        ProgressBar.Value = ProgressBar.Value + ProgressStep
         ' Relative levels and diet concentrations are ratios with no weight unit, so they are not
         ' converted between unit systems.
         LevelOfDMI = modSheep.RM.GetString("rpLevelOfDMI") & "  " & Format$(modSheep.Sheep.LevelOfDMI, "0.00") & " " & modSheep.RM.GetString("unPerBW")
@@ -240,9 +240,9 @@ Partial Public Class frmSheep
         DietaryNSC = modSheep.RM.GetString("rpDietNSC") & "  " & Format$(modSheep.Sheep.DietaryNSC, "0.0") & " " & modSheep.RM.GetString("unPerDM")
         AshConc = modSheep.RM.GetString("rpDietAsh") & "  " & Format$(modSheep.Sheep.AshConc, "0.0") & " " & modSheep.RM.GetString("unPerDM")
         FatConc = modSheep.RM.GetString("rpDietFat") & "  " & Format$(modSheep.Sheep.FatConc, "0.0") & " " & modSheep.RM.GetString("unPerDM")
-        NDFI = modSheep.RM.GetString("rpNDFI") & "  " & Format$(modSheep.Sheep.NDFI * Increment1, "0.000") & MetricDay
-        eNDFReq = modSheep.RM.GetString("rpeNDFReq") & "  " & Format$(modSheep.Sheep.EffectiveNDFRequired * Increment1, "0.000") & MetricDay
-        eNDFI = modSheep.RM.GetString("rpeNDFI") & "  " & Format$(modSheep.Sheep.TotaleNDF * Increment1, "0.000") & MetricDay
+        NDFI = modSheep.RM.GetString("rpNDFI") & "  " & Format$(modSheep.Sheep.NDFI * DailyWeightFactor, "0.000") & MetricDay
+        eNDFReq = modSheep.RM.GetString("rpeNDFReq") & "  " & Format$(modSheep.Sheep.EffectiveNDFRequired * DailyWeightFactor, "0.000") & MetricDay
+        eNDFI = modSheep.RM.GetString("rpeNDFI") & "  " & Format$(modSheep.Sheep.TotaleNDF * DailyWeightFactor, "0.000") & MetricDay
         ' The " ###0" pattern prints a leading space and whole grams with no padding zeros; a zero
         ' value still prints as "0". The second figure is the same fraction expressed as a
         ' percentage of NDF intake.
@@ -252,16 +252,16 @@ Partial Public Class frmSheep
         ' zero. For example, 0.30 starch with 1.50 DMI gives 0.30 × 100 / 1.50 = 20.00.
         Starch = modSheep.RM.GetString("rpStarch") & "  " & Format$(IIf(modSheep.Sheep.DMI > 0.0!, modSheep.Sheep.TotalStarch * 100 / modSheep.Sheep.DMI, 0), " #0.00") & " " & modSheep.RM.GetString("unPerDM")
 
-        ProgressBar.Value = ProgressBar.Value + NumberOfSections
+        ProgressBar.Value = ProgressBar.Value + ProgressStep
         ' MEI stays in Mcal per day in both unit systems. Only the per-weight concentrations that
         ' follow are converted.
         MEIoverMEMaint = modSheep.RM.GetString("rpMEIoverMaint") & "  " & Format$(modSheep.Sheep.MEIoverMEMaint, "0.000")
         MEI = modSheep.RM.GetString("rpMEI") & "  " & Format$(modSheep.Sheep.MEI, "0.000") & " " & modSheep.RM.GetString("unMcalDay")
         ' Energy per unit of weight is converted by multiplying by kilograms per pound, because
         ' the weight sits in the denominator. For example, 2.500 Mcal per kg × 0.45359 = 1.134
-        ' Mcal per lb. In metric mode Increment2 is 1 and the value passes through unchanged.
-        DietME = modSheep.RM.GetString("rpDietME") & "  " & Format$(modSheep.Sheep.TotalMEConc * Increment2, "0.000") & MbwUnit
-        DietNEl = modSheep.RM.GetString("rpDietNEl") & "  " & Format$(modSheep.Sheep.TotalNElConc * Increment2, "0.000") & MbwUnit
+        ' Mcal per lb. In metric mode PerWeightFactor is 1 and the value passes through unchanged.
+        DietME = modSheep.RM.GetString("rpDietME") & "  " & Format$(modSheep.Sheep.TotalMEConc * PerWeightFactor, "0.000") & MbwUnit
+        DietNEl = modSheep.RM.GetString("rpDietNEl") & "  " & Format$(modSheep.Sheep.TotalNElConc * PerWeightFactor, "0.000") & MbwUnit
         RumenpH = modSheep.RM.GetString("rpRumenpH") & "  " & Format$(modSheep.Sheep.pH, "Fixed")
         ' The balance and its percentage of the requirement go on separate lines. The five spaces
         ' indent the second line inside the table cell.
@@ -272,7 +272,7 @@ Partial Public Class frmSheep
         CPI = modSheep.RM.GetString("rpCPI") & "  " & Format$(modSheep.Sheep.TotalCP * 1000, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
         MPI = modSheep.RM.GetString("rpMPI") & "  " & Format$(modSheep.Sheep.MPI, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
 
-        ProgressBar.Value = ProgressBar.Value + NumberOfSections
+        ProgressBar.Value = ProgressBar.Value + ProgressStep
         BactMP = modSheep.RM.GetString("rpBactMP") & "  " & Format$(modSheep.Sheep.MPBact, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
         FeedMP = modSheep.RM.GetString("rpFeedMP") & "  " & Format$(modSheep.Sheep.MPFeed, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
         MPConc = modSheep.RM.GetString("rpMPConc") & "  " & Format$(modSheep.Sheep.MPConc, "0.0") & " " & modSheep.RM.GetString("unGKGDMI")
@@ -286,7 +286,7 @@ Partial Public Class frmSheep
         KpConc = modSheep.RM.GetString("rpGrainKp") & "  " & Format$(modSheep.Sheep.KpConc, "0.00") & " " & modSheep.RM.GetString("unPerHR")
         KpLiquid = modSheep.RM.GetString("rpLiquidKp") & "  " & Format$(modSheep.Sheep.KpLiquid, "0.00") & " " & modSheep.RM.GetString("unPerHR")
 
-        ProgressBar.Value = ProgressBar.Value + NumberOfSections
+        ProgressBar.Value = ProgressBar.Value + ProgressStep
         ' The fecal component values are printed with one decimal and carry no unit text. The row
         ' labels of the fecal tables give the unit.
         UndigOM = Format$(modSheep.Sheep.UndigOM, "0.0")
@@ -308,7 +308,7 @@ Partial Public Class frmSheep
         MicroAsh = Format$(modSheep.Sheep.MicroAsh, "0.0")
         MicroTotal = Format$(modSheep.Sheep.MicroTotal, "0.0")
 
-        ProgressBar.Value = ProgressBar.Value + NumberOfSections
+        ProgressBar.Value = ProgressBar.Value + ProgressStep
 
         EndoOM = Format$(modSheep.Sheep.EndoOM, "0.0")
         EndoCP = Format$(modSheep.Sheep.EndoCP, "0.0")
@@ -346,7 +346,7 @@ Partial Public Class frmSheep
             End If
         End If
 
-        ProgressBar.Value = ProgressBar.Value + NumberOfSections
+        ProgressBar.Value = ProgressBar.Value + ProgressStep
         ' The Percent format multiplies by 100 and prints two decimals and a percent sign, so
         ' these properties hold fractions. For example, 0.683 prints as 68.30%.
         TotalDM = modSheep.RM.GetString("rpTotalDM") & "  " & Format$(modSheep.Sheep.TotalDM_per, "Percent")
@@ -379,9 +379,9 @@ Partial Public Class frmSheep
         P_Req = Format$(modSheep.Sheep.P_Req, "0")
         P_Balance = Format$(modSheep.Sheep.P_Balance, "0")
 
-        ProgressBar.Value = ProgressBar.Value + NumberOfSections
+        ProgressBar.Value = ProgressBar.Value + ProgressStep
 
-        MilkFromReservesLoss = modSheep.RM.GetString("rpMilkFromFat") & "  " & Format$(modSheep.Sheep.MilkFromReservesLoss * Increment1, "0.000") & MetricDay
+        MilkFromReservesLoss = modSheep.RM.GetString("rpMilkFromFat") & "  " & Format$(modSheep.Sheep.MilkFromReservesLoss * DailyWeightFactor, "0.000") & MetricDay
         MilkNPFromProteinLoss = modSheep.RM.GetString("rpMilkNPFromProteinLoss") & "  " & Format$(modSheep.Sheep.MilkProteinFromReservesLoss, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
         ' The infinite case is detected by comparing text. Only a value that CStr prints exactly
         ' as "Infinity" takes this branch; every other value goes through Abs and is rounded to
@@ -400,19 +400,19 @@ Partial Public Class frmSheep
         If InStr(modSheep.Sheep.AnimalType, "Lamb", CompareMethod.Binary) > 0 Or InStr(modSheep.Sheep.AnimalType, "Kid", CompareMethod.Binary) > 0 Then
             LWG = modSheep.RM.GetString("rpLWC") & "  " & Format$(modSheep.Sheep.LWG, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
         Else
-            LWG = modSheep.RM.GetString("rpLWC") & "  " & Format$(modSheep.Sheep.LWG * Increment1, "0.000") & MetricDay
+            LWG = modSheep.RM.GetString("rpLWC") & "  " & Format$(modSheep.Sheep.LWG * DailyWeightFactor, "0.000") & MetricDay
         End If
         MPGrowth = modSheep.RM.GetString("rpMPGrLWG") & "  " & Format$(modSheep.Sheep.MPGrowth, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
         NPGrowth = modSheep.RM.GetString("rpNPGrLWG") & "  " & Format$(modSheep.Sheep.NPGrowth, "0") & " " & modSheep.RM.GetString("rpGrdGrDay")
 
 
-        ProgressBar.Value = ProgressBar.Value + NumberOfSections
+        ProgressBar.Value = ProgressBar.Value + ProgressStep
         Dim RStitle As New C1.C1Preview.RenderText(pdocReport)
-        Dim RSDay_ As New C1.C1Preview.RenderText(pdocReport)
-        Dim RSDay As New C1.C1Preview.RenderText(pdocReport)
+        Dim RSPageHeader As New C1.C1Preview.RenderText(pdocReport)
+        Dim RSSectionTitle As New C1.C1Preview.RenderText(pdocReport)
         Dim RS As New C1.C1Preview.RenderText(pdocReport)
-        ' The RSDay font, Arial 12 bold, is reused as the title font of each section table.
-        RSDay.Style.Font = New Font("Arial", 12, FontStyle.Bold)
+        ' The RSSectionTitle font, Arial 12 bold, is reused as the title font of each section table.
+        RSSectionTitle.Style.Font = New Font("Arial", 12, FontStyle.Bold)
         RS.Style.Font = New Font("Arial", 10, FontStyle.Bold)
 
         ' MeasurementDevice is set on the C1PrintDocument type rather than on pdocReport, so it
@@ -433,12 +433,12 @@ Partial Public Class frmSheep
             .PageLayout.PageSettings.TopMargin = CType(1 / 2, C1.C1Preview.Unit)
             .PageLayout.PageSettings.BottomMargin = CType(1 / 2, C1.C1Preview.Unit)
 
-            RSDay_.Style.Font = New Font("Arial", 12, FontStyle.Bold)
-            RSDay_.Style.TextAlignHorz = AlignHorzEnum.Center
+            RSPageHeader.Style.Font = New Font("Arial", 12, FontStyle.Bold)
+            RSPageHeader.Style.TextAlignHorz = AlignHorzEnum.Center
 
-            RSDay_.Text = FileLocation
+            RSPageHeader.Text = FileLocation
             ' Every page header shows the simulation path without its last four characters.
-            .PageLayout.PageHeader = RSDay_
+            .PageLayout.PageHeader = RSPageHeader
 
             .PageLayout.PageHeader.Height = New C1.C1Preview.Unit(0.4, UnitTypeEnum.Inch)
 
@@ -457,7 +457,7 @@ Partial Public Class frmSheep
                 .Cols(2).Width = New C1.C1Preview.Unit(1, UnitTypeEnum.Inch)
 
                 ' The date is stamped when the report is built, not when it is printed.
-                .Cells(0, 0).Text = Format(Now, "dd MMM yyyy").ToString
+                .Cells(0, 0).Text = Format(Now, "dd MMM yyyy")
                 If FOMString <> "" Then
                     .Cells(0, 1).Text = FOMString
                 End If
@@ -581,7 +581,7 @@ Partial Public Class frmSheep
                     RTEPMMEreq.CellStyle.Padding.Bottom = CType("1mm", C1.C1Preview.Unit)
                     RTEPMMEreq.CellStyle.Padding.Top = CType("1mm", C1.C1Preview.Unit)
 
-                    ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                    ProgressBar.Value = ProgressBar.Value + ProgressStep
 
                     ' Every cell gets a thin dark-grey border. Labels in the first column are
                     ' left-aligned, all other columns are centred, and everything is centred
@@ -612,7 +612,7 @@ Partial Public Class frmSheep
 
                     .RenderBlock(RTEPMMEreq)
 
-                    ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                    ProgressBar.Value = ProgressBar.Value + ProgressStep
                     .RenderInlineText(vbCrLf & vbCrLf)
                 Else
                     ' This is the growth layout. It has a 7-row requirement table with a single
@@ -713,7 +713,7 @@ Partial Public Class frmSheep
                     RTEPMME.Cells(1, 2).Style.Borders.Top = New LineDef(CType("0.5pt", C1.C1Preview.Unit), Color.DarkGray)
                     RTEPMME.Cells(1, 3).Style.Borders.Top = New LineDef(CType("0.5pt", C1.C1Preview.Unit), Color.DarkGray)
                     .RenderBlock(RTEPMME)
-                    ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                    ProgressBar.Value = ProgressBar.Value + ProgressStep
                     ' This is the footnote for the growth row's asterisk. It is rendered straight
                     ' after the table so the two stay together.
                     .RenderInlineText(vbCrLf & "* " & modSheep.RM.GetString("rpGrowthMsg1") & "  " & modSheep.RM.GetString("rpGrowthMsg2"))
@@ -778,11 +778,11 @@ Partial Public Class frmSheep
                         Next j
                     Next i
 
-                    ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                    ProgressBar.Value = ProgressBar.Value + ProgressStep
                     .RenderBlock(RTEPM)
 
 
-                    ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                    ProgressBar.Value = ProgressBar.Value + ProgressStep
                     .RenderInlineText(vbCrLf & vbCrLf & vbCrLf & vbCrLf)
 
                     RStitle.Style.Font = New Font("Arial", 12, FontStyle.Bold)
@@ -797,7 +797,7 @@ Partial Public Class frmSheep
 
                 End If
 
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
 
                 ' The animal description table has two rows. Row 0 holds the section title in its
                 ' first cell. Row 1 holds three columns of stacked lines chosen by animal type.
@@ -820,7 +820,7 @@ Partial Public Class frmSheep
 
                 Dim RTtText0 As New C1.C1Preview.RenderText(pdocReport)
                 RTtText0.Text = modSheep.RM.GetString("rpAnimalTitle")
-                RTtText0.Style.Font = RSDay.Style.Font
+                RTtText0.Style.Font = RSSectionTitle.Style.Font
                 RTt.Cells(0, 0).RenderObject = RTtText0
 
                 Dim RTtText1 As C1.C1Preview.TableCell = RTt.Cells(1, 0)
@@ -828,17 +828,17 @@ Partial Public Class frmSheep
                 ' These tests use exact, case-sensitive equality on the type name. Any other name
                 ' falls through to the Else list, which has no wool lines.
                 If modSheep.Sheep.AnimalType = "Lactating Ewe" Then
-                    RTtText1.Text = FileName & vbCrLf & Age & vbCrLf & FBW & vbCrLf & SBW & vbCrLf & SRW & vbCrLf & WoolDepth & vbCrLf & Year
+                    RTtText1.Text = AnimalTypeLine & vbCrLf & Age & vbCrLf & FBW & vbCrLf & SBW & vbCrLf & SRW & vbCrLf & WoolDepth & vbCrLf & WoolProduction
                 ElseIf modSheep.Sheep.AnimalType = "Dry Ewe" Then
                     ' Dry Ewe omits wool production here because it opens the second column
                     ' instead.
-                    RTtText1.Text = FileName & vbCrLf & Age & vbCrLf & FBW & vbCrLf & SBW & vbCrLf & SRW & vbCrLf & WoolDepth 'remove the year
+                    RTtText1.Text = AnimalTypeLine & vbCrLf & Age & vbCrLf & FBW & vbCrLf & SBW & vbCrLf & SRW & vbCrLf & WoolDepth 'remove the year
                 ElseIf modSheep.Sheep.AnimalType = "Lactating Does" Then
-                    RTtText1.Text = FileName & vbCrLf & Age & vbCrLf & FBW & vbCrLf & SBW & vbCrLf & SRW 'remove the wool depth and wool production
+                    RTtText1.Text = AnimalTypeLine & vbCrLf & Age & vbCrLf & FBW & vbCrLf & SBW & vbCrLf & SRW 'remove the wool depth and wool production
                 ElseIf modSheep.Sheep.AnimalType = "Dry Does" Then
-                    RTtText1.Text = FileName & vbCrLf & Age & vbCrLf & FBW & vbCrLf & SBW & vbCrLf & SRW 'remove the wool depth and the wool production
+                    RTtText1.Text = AnimalTypeLine & vbCrLf & Age & vbCrLf & FBW & vbCrLf & SBW & vbCrLf & SRW 'remove the wool depth and the wool production
                 Else
-                    RTtText1.Text = FileName & vbCrLf & Age & vbCrLf & FBW & vbCrLf & SBW & vbCrLf & SRW
+                    RTtText1.Text = AnimalTypeLine & vbCrLf & Age & vbCrLf & FBW & vbCrLf & SBW & vbCrLf & SRW
                 End If
                 RStitle.Style.Font = New Font("Arial", 10)
                 RTtText1.Style.Font = RStitle.Style.Font
@@ -850,19 +850,19 @@ Partial Public Class frmSheep
                 ' word.
                 Dim RTtText2 As C1.C1Preview.TableCell = RTt.Cells(1, 1)
                 If InStr(modSheep.Sheep.AnimalType, "Lamb", CompareMethod.Binary) > 0 Then
-                    RTtText2.Text = WoolDepth & vbCrLf & Year & vbCrLf & Tc & vbCrLf & Tp  'CHANGE 3/08
+                    RTtText2.Text = WoolDepth & vbCrLf & WoolProduction & vbCrLf & Tc & vbCrLf & Tp  'CHANGE 3/08
                 ElseIf InStr(modSheep.Sheep.AnimalType, "Kid", CompareMethod.Binary) > 0 Then
                     RTtText2.Text = Tc & vbCrLf & Tp
                 ElseIf modSheep.Sheep.AnimalType = "Lactating Ewe" Or modSheep.Sheep.AnimalType = "Lactating Does" Then
                     RTtText2.Text = Tc & vbCrLf & Tp & vbCrLf & Wind & vbCrLf & Rainfall & vbCrLf & HDist & vbCrLf & VDist & vbCrLf & BCS
                 ElseIf modSheep.Sheep.AnimalType = "Dry Ewe" Then
-                    RTtText2.Text = Year & vbCrLf & Tc & vbCrLf & Tp & vbCrLf & Wind & vbCrLf & Rainfall & vbCrLf & HDist
+                    RTtText2.Text = WoolProduction & vbCrLf & Tc & vbCrLf & Tp & vbCrLf & Wind & vbCrLf & Rainfall & vbCrLf & HDist
                 ElseIf modSheep.Sheep.AnimalType = "Dry Does" Then
                     RTtText2.Text = Tc & vbCrLf & Tp & vbCrLf & Wind & vbCrLf & Rainfall & vbCrLf & HDist
                 ElseIf modSheep.Sheep.AnimalType = "Ram" Or modSheep.Sheep.AnimalType = "Sheep Wether" Then
                     ' Only the exact names "Ram" and "Sheep Wether" take this branch. Other male
                     ' type names get the Else list.
-                    RTtText2.Text = WoolDepth & vbCrLf & Year & vbCrLf & Tc & vbCrLf & Tp & vbCrLf & Wind  'CHANGE 3/08
+                    RTtText2.Text = WoolDepth & vbCrLf & WoolProduction & vbCrLf & Tc & vbCrLf & Tp & vbCrLf & Wind  'CHANGE 3/08
                 Else
                     RTtText2.Text = Tc & vbCrLf & Tp & vbCrLf & Wind
                 End If
@@ -889,7 +889,7 @@ Partial Public Class frmSheep
                     Next j
                 Next i
                 .RenderBlock(RTt)
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
 
                 If (InStr(modSheep.Sheep.AnimalType, "Lamb", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Kid", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Ram", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Billy", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Wether", CompareMethod.Binary) = 0) Then
                     .RenderInlineText(vbCrLf & vbCrLf)
@@ -914,7 +914,7 @@ Partial Public Class frmSheep
                 RTD.Cols(2).Width = New C1.C1Preview.Unit(2.4, UnitTypeEnum.Inch)
                 Dim RTDText0 As New C1.C1Preview.RenderText(pdocReport)
                 RTDText0.Text = modSheep.RM.GetString("rpDietTitle")
-                RTDText0.Style.Font = RSDay.Style.Font
+                RTDText0.Style.Font = RSSectionTitle.Style.Font
                 RTD.Cells(0, 0).RenderObject = RTDText0
 
                 Dim RTDText1 As C1.C1Preview.TableCell = RTD.Cells(1, 0)
@@ -935,7 +935,7 @@ Partial Public Class frmSheep
                     Next j
                 Next i
                 .RenderBlock(RTD)
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
                 If (InStr(modSheep.Sheep.AnimalType, "Lamb", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Kid", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Ram", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Billy", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Wether", CompareMethod.Binary) = 0) Then
                     .RenderInlineText(vbCrLf & vbCrLf)
                 Else
@@ -957,7 +957,7 @@ Partial Public Class frmSheep
 
                 Dim RTRText0 As New C1.C1Preview.RenderText(pdocReport)
                 RTRText0.Text = modSheep.RM.GetString("rpRumenTitle")
-                RTRText0.Style.Font = RSDay.Style.Font
+                RTRText0.Style.Font = RSSectionTitle.Style.Font
                 RTR.Cells(0, 0).RenderObject = RTRText0
 
                 Dim RTRText1 As C1.C1Preview.TableCell = RTR.Cells(1, 0)
@@ -969,7 +969,7 @@ Partial Public Class frmSheep
                 ' sections share one table and one row of titles.
                 Dim RTRText00 As New C1.C1Preview.RenderText(pdocReport)
                 RTRText00.Text = modSheep.RM.GetString("rpReservesTitle")
-                RTRText00.Style.Font = RSDay.Style.Font
+                RTRText00.Style.Font = RSSectionTitle.Style.Font
                 RTR.Cells(0, 1).RenderObject = RTRText00
 
                 Dim RTRText2 As C1.C1Preview.TableCell = RTR.Cells(1, 1) 'CHANGE 3/08
@@ -999,7 +999,7 @@ Partial Public Class frmSheep
                 Next i
                 .RenderBlock(RTR)
                 .RenderInlineText(vbCrLf & vbCrLf)
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
 
                 Dim RTE As New C1.C1Preview.RenderTable(pdocReport)
                 For i = 0 To 2
@@ -1015,7 +1015,7 @@ Partial Public Class frmSheep
                 RTE.Cols(2).Width = New C1.C1Preview.Unit(2.7, UnitTypeEnum.Inch)
                 Dim RTEText0 As New C1.C1Preview.RenderText(pdocReport)
                 RTEText0.Text = modSheep.RM.GetString("rpEnergyTitle")
-                RTEText0.Style.Font = RSDay.Style.Font
+                RTEText0.Style.Font = RSSectionTitle.Style.Font
                 RTE.Cells(0, 0).RenderObject = RTEText0
 
                 Dim RTEText1 As C1.C1Preview.TableCell = RTE.Cells(1, 0)
@@ -1025,7 +1025,7 @@ Partial Public Class frmSheep
 
                 Dim RTEText00 As New C1.C1Preview.RenderText(pdocReport)
                 RTEText00.Text = modSheep.RM.GetString("rpProteinTitle")
-                RTEText00.Style.Font = RSDay.Style.Font
+                RTEText00.Style.Font = RSSectionTitle.Style.Font
                 RTE.Cells(0, 1).RenderObject = RTEText00
 
                 Dim RTEText2 As C1.C1Preview.TableCell = RTE.Cells(1, 1)
@@ -1043,7 +1043,7 @@ Partial Public Class frmSheep
                     Next j
                 Next i
                 .RenderBlock(RTE)
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
 
                 ' Lambs and kids get four blank lines before the next table; all other types get
                 ' two.
@@ -1070,7 +1070,7 @@ Partial Public Class frmSheep
                 RTP.Cols(3).Width = New C1.C1Preview.Unit(1.9, UnitTypeEnum.Inch)
                 Dim RTPText0 As New C1.C1Preview.RenderText(pdocReport)
                 RTPText0.Text = modSheep.RM.GetString("rpPassageRateTitle")
-                RTPText0.Style.Font = RSDay.Style.Font
+                RTPText0.Style.Font = RSSectionTitle.Style.Font
                 RTP.Cells(0, 0).RenderObject = RTPText0
 
                 Dim RTPText1 As C1.C1Preview.TableCell = RTP.Cells(1, 0)
@@ -1080,7 +1080,7 @@ Partial Public Class frmSheep
 
                 Dim RTPText00 As New C1.C1Preview.RenderText(pdocReport)
                 RTPText00.Text = modSheep.RM.GetString("rpDigestibilityTitle")
-                RTPText00.Style.Font = RSDay.Style.Font
+                RTPText00.Style.Font = RSSectionTitle.Style.Font
                 RTP.Cells(0, 1).RenderObject = RTPText00
 
                 Dim RTPText2 As C1.C1Preview.TableCell = RTP.Cells(1, 1)
@@ -1102,7 +1102,7 @@ Partial Public Class frmSheep
                     Next j
                 Next i
                 .RenderBlock(RTP)
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
                 If (InStr(modSheep.Sheep.AnimalType, "Lamb", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Kid", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Ram", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Billy", CompareMethod.Binary) = 0) And (InStr(modSheep.Sheep.AnimalType, "Wether", CompareMethod.Binary) = 0) Then
                     .NewPage()
                 Else
@@ -1208,7 +1208,7 @@ Partial Public Class frmSheep
 
                 .RenderBlock(RTFO)
 
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
                 If (InStr(modSheep.Sheep.AnimalType, "Lamb", CompareMethod.Binary) > 0) Or (InStr(modSheep.Sheep.AnimalType, "Kid", CompareMethod.Binary) > 0) Then
                     .RenderInlineText(vbCrLf & vbCrLf & vbCrLf & vbCrLf)
                 Else
@@ -1301,7 +1301,7 @@ Partial Public Class frmSheep
 
                 .RenderBlock(RTFOCHO)
 
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
                 ' With more than nine feeds, the ration summary starts on a new page. Otherwise it
                 ' follows on the same page after some blank lines.
                 If modSheep.Sheep.Ration.Count > 9 Then 'CHANGE 3/08
@@ -1348,19 +1348,19 @@ Partial Public Class frmSheep
                 RTRS.Cells(0, 3).Text = modSheep.RM.GetString("ratTotal")
                 RTRS.Cells(0, 4).Text = modSheep.RM.GetString("rpRS_Cost")
 
-                Dim XyG As New clsFeed
-                Dim Result As Integer
+                Dim RationFeed As New clsFeed
+                Dim FeedRow As Integer
                 Dim FeedDM As Single
-                Dim TotalAf As Single
+                Dim FeedAsFed As Single
                 Dim PctOfDMFed As Single
                 Dim FeedCost As Single
                 Dim TotalDMFed As Single
                 Dim TotalAsFed As Single
                 Dim TotalFeedCost As Single
 
-                Result = 0
+                FeedRow = 0
                 FeedDM = 0.0
-                TotalAf = 0.0
+                FeedAsFed = 0.0
                 PctOfDMFed = 0.0
                 FeedCost = 0.0
                 TotalDMFed = 0.0
@@ -1371,55 +1371,55 @@ Partial Public Class frmSheep
                 ' divides each feed's share by that total, so the total has to be complete first.
                 ' QtyFed is read by position, so it must hold one entry per feed in the same order
                 ' as Ration, with the first feed at index 0.
-                For Each XyG In Sheep.Ration
-                    Result = Result + 1
-                    FeedDM = Sheep.QtyFed.Item(Result - 1)
+                For Each RationFeed In Sheep.Ration
+                    FeedRow = FeedRow + 1
+                    FeedDM = Sheep.QtyFed.Item(FeedRow - 1)
                     TotalDMFed = TotalDMFed + FeedDM
                 Next
 
-                ' Result goes back to 0 so the second pass again pairs each feed with its QtyFed
+                ' FeedRow goes back to 0 so the second pass again pairs each feed with its QtyFed
                 ' position. Feed rows start at row 1, leaving row 0 for the headers.
-                Result = 0
-                For Each XyG In Sheep.Ration
-                    Result = Result + 1
-                    RTRS.Cells(Result, 0).Text = XyG.FeedName
+                FeedRow = 0
+                For Each RationFeed In Sheep.Ration
+                    FeedRow = FeedRow + 1
+                    RTRS.Cells(FeedRow, 0).Text = RationFeed.FeedName
 
-                    FeedDM = Sheep.QtyFed.Item(Result - 1)
-                    RTRS.Cells(Result, 1).Text = Format(FeedDM, "0.000")
+                    FeedDM = Sheep.QtyFed.Item(FeedRow - 1)
+                    RTRS.Cells(FeedRow, 1).Text = Format(FeedDM, "0.000")
                     ' As-fed weight is dry matter divided by the feed's dry-matter fraction,
                     ' because DM is held as a percentage. For example, 1.2 of dry matter from a
                     ' feed at 88 percent DM gives 1.2 / 0.88 = 1.364 as fed. Every feed in the
                     ' ration needs a DM above zero for this figure to mean anything.
-                    TotalAf = FeedDM / (XyG.DM / 100.0!)
-                    TotalAsFed = TotalAsFed + TotalAf
-                    RTRS.Cells(Result, 2).Text = Format(TotalAf, "0.000")
+                    FeedAsFed = FeedDM / (RationFeed.DM / 100.0!)
+                    TotalAsFed = TotalAsFed + FeedAsFed
+                    RTRS.Cells(FeedRow, 2).Text = Format(FeedAsFed, "0.000")
                     ' This is the feed's share of dry matter as a fraction, which the Percent
                     ' format turns into a percentage. For example, 1.2 out of a 2.0 total gives
                     ' 0.6, shown as 60.00%. It depends on TotalDMFed having been fully summed in
                     ' the first pass.
                     PctOfDMFed = FeedDM / TotalDMFed
-                    RTRS.Cells(Result, 3).Text = Format(PctOfDMFed, "Percent")
+                    RTRS.Cells(FeedRow, 3).Text = Format(PctOfDMFed, "Percent")
                     ' Cost is applied per 1000 units of as-fed quantity, so the price is divided
                     ' by 1000 before it is scaled. For example, a cost of 250 and 1.364 as fed
                     ' gives 250 × 1.364 / 1000 = 0.341. TotalFeedCost adds up these per-feed
                     ' values and is reused later in the feed composition table.
-                    FeedCost = XyG.Cost * TotalAf / 1000.0!
+                    FeedCost = RationFeed.Cost * FeedAsFed / 1000.0!
                     TotalFeedCost = TotalFeedCost + FeedCost
                     ' The Currency format uses the current culture's currency symbol and decimal
                     ' places.
-                    RTRS.Cells(Result, 4).Text = Format(FeedCost, "Currency")
+                    RTRS.Cells(FeedRow, 4).Text = Format(FeedCost, "Currency")
                 Next
 
-                ' After the loop, Result equals the number of feeds, so Result + 1 is the row just
+                ' After the loop, FeedRow equals the number of feeds, so FeedRow + 1 is the row just
                 ' after the last feed. The table was sized for exactly one header row, one row per
                 ' feed and this total row.
-                RTRS.Cells(Result + 1, 0).Text = modSheep.RM.GetString("rpRS_Total")
-                RTRS.Cells(Result + 1, 1).Text = Format(TotalDMFed, "0.000")
-                RTRS.Cells(Result + 1, 2).Text = Format(TotalAsFed, "0.000")
+                RTRS.Cells(FeedRow + 1, 0).Text = modSheep.RM.GetString("rpRS_Total")
+                RTRS.Cells(FeedRow + 1, 1).Text = Format(TotalDMFed, "0.000")
+                RTRS.Cells(FeedRow + 1, 2).Text = Format(TotalAsFed, "0.000")
                 ' The total row always shows 100%, because every feed share is divided by the same
                 ' TotalDMFed. The shares therefore add up to one.
-                RTRS.Cells(Result + 1, 3).Text = Format(1, "Percent")
-                RTRS.Cells(Result + 1, 4).Text = Format(TotalFeedCost, "Currency")
+                RTRS.Cells(FeedRow + 1, 3).Text = Format(1, "Percent")
+                RTRS.Cells(FeedRow + 1, 4).Text = Format(TotalFeedCost, "Currency")
 
                 RTRS.RowSizingMode = C1.C1Preview.TableSizingModeEnum.Expand 'Contract, Automatic, Expand
                 'dont want a huge padding when rowsizingmode is set to contract, but we dont want it too small when the header is the only line in it.
@@ -1449,7 +1449,7 @@ Partial Public Class frmSheep
 
                 .RenderBlock(RTRS)
 
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
                 .NewPage()
 
 
@@ -1487,14 +1487,14 @@ Partial Public Class frmSheep
                 RTFC.Cells(0, 4).Text = modSheep.RM.GetString("fdForage2")
                 RTFC.Cells(0, 5).Text = modSheep.RM.GetString("fdDM2")
 
-                Result = 0
+                FeedRow = 0
                 Dim CatDesc As String
                 CatDesc = ""
-                For Each XyG In Sheep.Ration
-                    Result = Result + 1
-                    RTFC.Cells((Result), 0).Text = XyG.FeedName
+                For Each RationFeed In Sheep.Ration
+                    FeedRow = FeedRow + 1
+                    RTFC.Cells(FeedRow, 0).Text = RationFeed.FeedName
                     'use this select statement to identify the feed category
-                    Select Case XyG.Category
+                    Select Case RationFeed.Category
                         Case "By-Product Feed"
                             CatDesc = modSheep.RM.GetString("fdByProduct")
                         Case "Commercial Feed"
@@ -1514,18 +1514,18 @@ Partial Public Class frmSheep
                         Case Else
                             CatDesc = ""
                     End Select
-                    RTFC.Cells((Result), 1).Text = CatDesc
-                    RTFC.Cells((Result), 2).Text = XyG.IntRefNum
-                    RTFC.Cells((Result), 3).Text = Format(XyG.Cost, "0.00")
-                    RTFC.Cells((Result), 4).Text = Format(XyG.Forage, "0.00")
-                    RTFC.Cells((Result), 5).Text = Format(XyG.DM, "0.00")
+                    RTFC.Cells(FeedRow, 1).Text = CatDesc
+                    RTFC.Cells(FeedRow, 2).Text = RationFeed.IntRefNum
+                    RTFC.Cells(FeedRow, 3).Text = Format(RationFeed.Cost, "0.00")
+                    RTFC.Cells(FeedRow, 4).Text = Format(RationFeed.Forage, "0.00")
+                    RTFC.Cells(FeedRow, 5).Text = Format(RationFeed.DM, "0.00")
                 Next
-                Result = Result + 1
+                FeedRow = FeedRow + 1
                 ' In this table the total row fills only the cost column.
-                RTFC.Cells((Result), 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
+                RTFC.Cells(FeedRow, 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
                 ' TotalFeedCost is accumulated in the ration summary loop. That table therefore
                 ' has to be built before this one, or this cell has no cost to show.
-                RTFC.Cells((Result), 3).Text = Format(TotalFeedCost, "0.00")
+                RTFC.Cells(FeedRow, 3).Text = Format(TotalFeedCost, "0.00")
 
                 RTFC.RowSizingMode = C1.C1Preview.TableSizingModeEnum.Expand 'Contract, Automatic, Expand
                 'dont want a huge padding when rowsizingmode is set to contract, but we dont want it too small when the header is the only line in it.
@@ -1555,7 +1555,7 @@ Partial Public Class frmSheep
 
                 .RenderBlock(RTFC)
 
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
                 .RenderInlineText(vbCrLf & vbCrLf)
                 'PAGE 2 OF FEED COMPOSITION
 
@@ -1589,27 +1589,27 @@ Partial Public Class frmSheep
                 RTFC.Cells(0, 5).Text = modSheep.RM.GetString("fdFat2")
                 RTFC.Cells(0, 6).Text = modSheep.RM.GetString("fdAsh2")
 
-                Result = 0
-                For Each XyG In Sheep.Ration
-                    Result = Result + 1
-                    RTFC.Cells((Result), 0).Text = XyG.FeedName
-                    RTFC.Cells((Result), 1).Text = Format(XyG.NDF, "0.00")
-                    RTFC.Cells((Result), 2).Text = Format(XyG.Lignin, "0.00")
-                    RTFC.Cells((Result), 3).Text = Format(XyG.CP, "0.00")
-                    RTFC.Cells((Result), 4).Text = Format(XyG.Starch, "0.00")
-                    RTFC.Cells((Result), 5).Text = Format(XyG.Fat, "0.00")
-                    RTFC.Cells((Result), 6).Text = Format(XyG.Ash, "0.00")
+                FeedRow = 0
+                For Each RationFeed In Sheep.Ration
+                    FeedRow = FeedRow + 1
+                    RTFC.Cells(FeedRow, 0).Text = RationFeed.FeedName
+                    RTFC.Cells(FeedRow, 1).Text = Format(RationFeed.NDF, "0.00")
+                    RTFC.Cells(FeedRow, 2).Text = Format(RationFeed.Lignin, "0.00")
+                    RTFC.Cells(FeedRow, 3).Text = Format(RationFeed.CP, "0.00")
+                    RTFC.Cells(FeedRow, 4).Text = Format(RationFeed.Starch, "0.00")
+                    RTFC.Cells(FeedRow, 5).Text = Format(RationFeed.Fat, "0.00")
+                    RTFC.Cells(FeedRow, 6).Text = Format(RationFeed.Ash, "0.00")
                 Next
-                Result = Result + 1
-                RTFC.Cells((Result), 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
+                FeedRow = FeedRow + 1
+                RTFC.Cells(FeedRow, 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
                 ' The total row uses the ration-level concentrations stored on Sheep. A plain sum
                 ' of the per-feed percentages in the rows above would not give the ration value.
-                RTFC.Cells((Result), 1).Text = Format(modSheep.Sheep.NDFConc, "0.00")
-                RTFC.Cells((Result), 2).Text = Format(modSheep.Sheep.LigninNDFConc, "0.00")
-                RTFC.Cells((Result), 3).Text = Format(modSheep.Sheep.CPConc, "0.00")
-                RTFC.Cells((Result), 4).Text = Format(modSheep.Sheep.StarchConc, "0.00")
-                RTFC.Cells((Result), 5).Text = Format(modSheep.Sheep.FatConc, "0.00")
-                RTFC.Cells((Result), 6).Text = Format(modSheep.Sheep.AshConc, "0.00")
+                RTFC.Cells(FeedRow, 1).Text = Format(modSheep.Sheep.NDFConc, "0.00")
+                RTFC.Cells(FeedRow, 2).Text = Format(modSheep.Sheep.LigninNDFConc, "0.00")
+                RTFC.Cells(FeedRow, 3).Text = Format(modSheep.Sheep.CPConc, "0.00")
+                RTFC.Cells(FeedRow, 4).Text = Format(modSheep.Sheep.StarchConc, "0.00")
+                RTFC.Cells(FeedRow, 5).Text = Format(modSheep.Sheep.FatConc, "0.00")
+                RTFC.Cells(FeedRow, 6).Text = Format(modSheep.Sheep.AshConc, "0.00")
 
                 RTFC.RowSizingMode = C1.C1Preview.TableSizingModeEnum.Expand 'Contract, Automatic, Expand
                 'dont want a huge padding when rowsizingmode is set to contract, but we dont want it too small when the header is the only line in it.
@@ -1638,7 +1638,7 @@ Partial Public Class frmSheep
                 Next i
 
                 .RenderBlock(RTFC)
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
 
                 'PAGE 3 OF FEED COMPOSITION
 
@@ -1673,25 +1673,25 @@ Partial Public Class frmSheep
                 RTFC.Cells(0, 5).Text = modSheep.RM.GetString("fdADFIP2")
                 RTFC.Cells(0, 6).Text = modSheep.RM.GetString("fdCA2")
 
-                Result = 0
-                For Each XyG In Sheep.Ration
-                    Result = Result + 1
-                    RTFC.Cells((Result), 0).Text = XyG.FeedName
-                    RTFC.Cells((Result), 1).Text = Format(XyG.eNDF, "0.00")
-                    RTFC.Cells((Result), 2).Text = Format(XyG.SolP, "0.00")
-                    RTFC.Cells((Result), 3).Text = Format(XyG.NPN, "0.00")
-                    RTFC.Cells((Result), 4).Text = Format(XyG.NDFIP, "0.00")
-                    RTFC.Cells((Result), 5).Text = Format(XyG.ADFIP, "0.00")
-                    RTFC.Cells((Result), 6).Text = Format(XyG.CHO_A, "0.00")
+                FeedRow = 0
+                For Each RationFeed In Sheep.Ration
+                    FeedRow = FeedRow + 1
+                    RTFC.Cells(FeedRow, 0).Text = RationFeed.FeedName
+                    RTFC.Cells(FeedRow, 1).Text = Format(RationFeed.eNDF, "0.00")
+                    RTFC.Cells(FeedRow, 2).Text = Format(RationFeed.SolP, "0.00")
+                    RTFC.Cells(FeedRow, 3).Text = Format(RationFeed.NPN, "0.00")
+                    RTFC.Cells(FeedRow, 4).Text = Format(RationFeed.NDFIP, "0.00")
+                    RTFC.Cells(FeedRow, 5).Text = Format(RationFeed.ADFIP, "0.00")
+                    RTFC.Cells(FeedRow, 6).Text = Format(RationFeed.CHO_A, "0.00")
                 Next
-                Result = Result + 1
-                RTFC.Cells((Result), 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
-                RTFC.Cells((Result), 1).Text = Format(modSheep.Sheep.eNDFConc, "0.00")
-                RTFC.Cells((Result), 2).Text = Format(modSheep.Sheep.SolPConc, "0.00")
-                RTFC.Cells((Result), 3).Text = Format(modSheep.Sheep.NPNConc, "0.00")
-                RTFC.Cells((Result), 4).Text = Format(modSheep.Sheep.NDFIPConc, "0.00")
-                RTFC.Cells((Result), 5).Text = Format(modSheep.Sheep.ADFIPConc, "0.00")
-                RTFC.Cells((Result), 6).Text = Format(modSheep.Sheep.CHO_AConc, "0.00")
+                FeedRow = FeedRow + 1
+                RTFC.Cells(FeedRow, 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
+                RTFC.Cells(FeedRow, 1).Text = Format(modSheep.Sheep.eNDFConc, "0.00")
+                RTFC.Cells(FeedRow, 2).Text = Format(modSheep.Sheep.SolPConc, "0.00")
+                RTFC.Cells(FeedRow, 3).Text = Format(modSheep.Sheep.NPNConc, "0.00")
+                RTFC.Cells(FeedRow, 4).Text = Format(modSheep.Sheep.NDFIPConc, "0.00")
+                RTFC.Cells(FeedRow, 5).Text = Format(modSheep.Sheep.ADFIPConc, "0.00")
+                RTFC.Cells(FeedRow, 6).Text = Format(modSheep.Sheep.CHO_AConc, "0.00")
 
                 RTFC.RowSizingMode = C1.C1Preview.TableSizingModeEnum.Expand 'Contract, Automatic, Expand
                 'dont want a huge padding when rowsizingmode is set to contract, but we dont want it too small when the header is the only line in it.
@@ -1720,7 +1720,7 @@ Partial Public Class frmSheep
                 Next i
 
                 .RenderBlock(RTFC)
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
 
                 .RenderInlineText(vbCrLf & vbCrLf)
                 ' Feed composition continues on a new page, with its title repeated.
@@ -1757,25 +1757,25 @@ Partial Public Class frmSheep
                 RTFC.Cells(0, 5).Text = modSheep.RM.GetString("fdPB22")
                 RTFC.Cells(0, 6).Text = modSheep.RM.GetString("fdPB32")
 
-                Result = 0
-                For Each XyG In Sheep.Ration
-                    Result = Result + 1
-                    RTFC.Cells((Result), 0).Text = XyG.FeedName
-                    RTFC.Cells((Result), 1).Text = Format(XyG.CHO_B1, "0.00")
-                    RTFC.Cells((Result), 2).Text = Format(XyG.CHO_B2, "0.00")
-                    RTFC.Cells((Result), 3).Text = Format(XyG.Protein_A, "0.00")
-                    RTFC.Cells((Result), 4).Text = Format(XyG.Protein_B1, "0.00")
-                    RTFC.Cells((Result), 5).Text = Format(XyG.Protein_B2, "0.00")
-                    RTFC.Cells((Result), 6).Text = Format(XyG.Protein_B3, "0.00")
+                FeedRow = 0
+                For Each RationFeed In Sheep.Ration
+                    FeedRow = FeedRow + 1
+                    RTFC.Cells(FeedRow, 0).Text = RationFeed.FeedName
+                    RTFC.Cells(FeedRow, 1).Text = Format(RationFeed.CHO_B1, "0.00")
+                    RTFC.Cells(FeedRow, 2).Text = Format(RationFeed.CHO_B2, "0.00")
+                    RTFC.Cells(FeedRow, 3).Text = Format(RationFeed.Protein_A, "0.00")
+                    RTFC.Cells(FeedRow, 4).Text = Format(RationFeed.Protein_B1, "0.00")
+                    RTFC.Cells(FeedRow, 5).Text = Format(RationFeed.Protein_B2, "0.00")
+                    RTFC.Cells(FeedRow, 6).Text = Format(RationFeed.Protein_B3, "0.00")
                 Next
-                Result = Result + 1
-                RTFC.Cells((Result), 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
-                RTFC.Cells((Result), 1).Text = Format(modSheep.Sheep.CHO_B1Conc, "0.00")
-                RTFC.Cells((Result), 2).Text = Format(modSheep.Sheep.CHO_B2Conc, "0.00")
-                RTFC.Cells((Result), 3).Text = Format(modSheep.Sheep.P_AConc, "0.00")
-                RTFC.Cells((Result), 4).Text = Format(modSheep.Sheep.P_B1Conc, "0.00")
-                RTFC.Cells((Result), 5).Text = Format(modSheep.Sheep.P_B2Conc, "0.00")
-                RTFC.Cells((Result), 6).Text = Format(modSheep.Sheep.P_B3Conc, "0.00")
+                FeedRow = FeedRow + 1
+                RTFC.Cells(FeedRow, 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
+                RTFC.Cells(FeedRow, 1).Text = Format(modSheep.Sheep.CHO_B1Conc, "0.00")
+                RTFC.Cells(FeedRow, 2).Text = Format(modSheep.Sheep.CHO_B2Conc, "0.00")
+                RTFC.Cells(FeedRow, 3).Text = Format(modSheep.Sheep.P_AConc, "0.00")
+                RTFC.Cells(FeedRow, 4).Text = Format(modSheep.Sheep.P_B1Conc, "0.00")
+                RTFC.Cells(FeedRow, 5).Text = Format(modSheep.Sheep.P_B2Conc, "0.00")
+                RTFC.Cells(FeedRow, 6).Text = Format(modSheep.Sheep.P_B3Conc, "0.00")
 
                 RTFC.RowSizingMode = C1.C1Preview.TableSizingModeEnum.Expand 'Contract, Automatic, Expand
                 'dont want a huge padding when rowsizingmode is set to contract, but we dont want it too small when the header is the only line in it.
@@ -1804,7 +1804,7 @@ Partial Public Class frmSheep
                 Next i
 
                 .RenderBlock(RTFC)
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
 
                 .RenderInlineText(vbCrLf & vbCrLf)
 
@@ -1840,25 +1840,25 @@ Partial Public Class frmSheep
                 RTFC.Cells(0, 5).Text = modSheep.RM.GetString("fdPB1_ID2")
                 RTFC.Cells(0, 6).Text = modSheep.RM.GetString("fdPB2_ID2")
 
-                Result = 0
-                For Each XyG In Sheep.Ration
-                    Result = Result + 1
-                    RTFC.Cells((Result), 0).Text = XyG.FeedName
-                    RTFC.Cells((Result), 1).Text = Format(XyG.ID_CHO_A, "0.00")
-                    RTFC.Cells((Result), 2).Text = Format(XyG.ID_CHO_B1, "0.00")
-                    RTFC.Cells((Result), 3).Text = Format(XyG.ID_CHO_B2, "0.00")
-                    RTFC.Cells((Result), 4).Text = Format(XyG.ID_Protein_A, "0.00")
-                    RTFC.Cells((Result), 5).Text = Format(XyG.ID_Protein_B1, "0.00")
-                    RTFC.Cells((Result), 6).Text = Format(XyG.ID_Protein_B2, "0.00")
+                FeedRow = 0
+                For Each RationFeed In Sheep.Ration
+                    FeedRow = FeedRow + 1
+                    RTFC.Cells(FeedRow, 0).Text = RationFeed.FeedName
+                    RTFC.Cells(FeedRow, 1).Text = Format(RationFeed.ID_CHO_A, "0.00")
+                    RTFC.Cells(FeedRow, 2).Text = Format(RationFeed.ID_CHO_B1, "0.00")
+                    RTFC.Cells(FeedRow, 3).Text = Format(RationFeed.ID_CHO_B2, "0.00")
+                    RTFC.Cells(FeedRow, 4).Text = Format(RationFeed.ID_Protein_A, "0.00")
+                    RTFC.Cells(FeedRow, 5).Text = Format(RationFeed.ID_Protein_B1, "0.00")
+                    RTFC.Cells(FeedRow, 6).Text = Format(RationFeed.ID_Protein_B2, "0.00")
                 Next
-                Result = Result + 1
-                RTFC.Cells((Result), 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
-                RTFC.Cells((Result), 1).Text = Format(modSheep.Sheep.DIGCAConc, "0.00")
-                RTFC.Cells((Result), 2).Text = Format(modSheep.Sheep.DIGCB1Conc, "0.00")
-                RTFC.Cells((Result), 3).Text = Format(modSheep.Sheep.DIGCB2Conc, "0.00")
-                RTFC.Cells((Result), 4).Text = Format(modSheep.Sheep.DIGPAConc, "0.00")
-                RTFC.Cells((Result), 5).Text = Format(modSheep.Sheep.DIGPB1Conc, "0.00")
-                RTFC.Cells((Result), 6).Text = Format(modSheep.Sheep.DIGPB2Conc, "0.00")
+                FeedRow = FeedRow + 1
+                RTFC.Cells(FeedRow, 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
+                RTFC.Cells(FeedRow, 1).Text = Format(modSheep.Sheep.DIGCAConc, "0.00")
+                RTFC.Cells(FeedRow, 2).Text = Format(modSheep.Sheep.DIGCB1Conc, "0.00")
+                RTFC.Cells(FeedRow, 3).Text = Format(modSheep.Sheep.DIGCB2Conc, "0.00")
+                RTFC.Cells(FeedRow, 4).Text = Format(modSheep.Sheep.DIGPAConc, "0.00")
+                RTFC.Cells(FeedRow, 5).Text = Format(modSheep.Sheep.DIGPB1Conc, "0.00")
+                RTFC.Cells(FeedRow, 6).Text = Format(modSheep.Sheep.DIGPB2Conc, "0.00")
 
                 RTFC.RowSizingMode = C1.C1Preview.TableSizingModeEnum.Expand 'Contract, Automatic, Expand
                 'dont want a huge padding when rowsizingmode is set to contract, but we dont want it too small when the header is the only line in it.
@@ -1882,7 +1882,7 @@ Partial Public Class frmSheep
                 Next i
 
                 .RenderBlock(RTFC)
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
 
                 .RenderInlineText(vbCrLf & vbCrLf)
 
@@ -1914,23 +1914,23 @@ Partial Public Class frmSheep
                 RTFC.Cells(0, 4).Text = modSheep.RM.GetString("fdCalcium2")
                 RTFC.Cells(0, 5).Text = modSheep.RM.GetString("fdPhosphorus2")
 
-                Result = 0
-                For Each XyG In Sheep.Ration
-                    Result = Result + 1
-                    RTFC.Cells((Result), 0).Text = XyG.FeedName
-                    RTFC.Cells((Result), 1).Text = Format(XyG.ID_Protein_B3, "0.00")
-                    RTFC.Cells((Result), 2).Text = Format(XyG.ID_Fat, "0.00")
-                    RTFC.Cells((Result), 3).Text = Format(XyG.ID_Ash, "0.00")
-                    RTFC.Cells((Result), 4).Text = Format(XyG.Ca, "0.00")
-                    RTFC.Cells((Result), 5).Text = Format(XyG.P, "0.00")
+                FeedRow = 0
+                For Each RationFeed In Sheep.Ration
+                    FeedRow = FeedRow + 1
+                    RTFC.Cells(FeedRow, 0).Text = RationFeed.FeedName
+                    RTFC.Cells(FeedRow, 1).Text = Format(RationFeed.ID_Protein_B3, "0.00")
+                    RTFC.Cells(FeedRow, 2).Text = Format(RationFeed.ID_Fat, "0.00")
+                    RTFC.Cells(FeedRow, 3).Text = Format(RationFeed.ID_Ash, "0.00")
+                    RTFC.Cells(FeedRow, 4).Text = Format(RationFeed.Ca, "0.00")
+                    RTFC.Cells(FeedRow, 5).Text = Format(RationFeed.P, "0.00")
                 Next
-                Result = Result + 1
-                RTFC.Cells((Result), 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
-                RTFC.Cells((Result), 1).Text = Format(modSheep.Sheep.DIGPB3Conc, "0.00")
-                RTFC.Cells((Result), 2).Text = Format(modSheep.Sheep.DIGFatConc, "0.00")
-                RTFC.Cells((Result), 3).Text = Format(modSheep.Sheep.DIGAshConc, "0.00")
-                RTFC.Cells((Result), 4).Text = Format(modSheep.Sheep.Ca_Conc, "0.00")
-                RTFC.Cells((Result), 5).Text = Format(modSheep.Sheep.P_Conc, "0.00")
+                FeedRow = FeedRow + 1
+                RTFC.Cells(FeedRow, 0).Text = modSheep.RM.GetString("ratTotal") '1st entry of total line
+                RTFC.Cells(FeedRow, 1).Text = Format(modSheep.Sheep.DIGPB3Conc, "0.00")
+                RTFC.Cells(FeedRow, 2).Text = Format(modSheep.Sheep.DIGFatConc, "0.00")
+                RTFC.Cells(FeedRow, 3).Text = Format(modSheep.Sheep.DIGAshConc, "0.00")
+                RTFC.Cells(FeedRow, 4).Text = Format(modSheep.Sheep.Ca_Conc, "0.00")
+                RTFC.Cells(FeedRow, 5).Text = Format(modSheep.Sheep.P_Conc, "0.00")
 
                 RTFC.RowSizingMode = C1.C1Preview.TableSizingModeEnum.Expand
                 'dont want a huge padding when rowsizingmode is set to contract, but we dont want it too small when the header is the only line in it.
@@ -1958,7 +1958,7 @@ Partial Public Class frmSheep
                 Next i
 
                 .RenderBlock(RTFC)
-                ProgressBar.Value = ProgressBar.Value + NumberOfSections
+                ProgressBar.Value = ProgressBar.Value + ProgressStep
 
             Else
                 ' This message is shown when no feed quantity is recorded. It is the only content

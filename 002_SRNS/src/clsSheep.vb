@@ -112,7 +112,7 @@ Public Class clsSheep
     End Set
   End Property
 
-  Public Property ReferenceThermalLength As Integer
+  Public Property WoolDepth As Integer
     Get
       Return m_F
     End Get
@@ -143,7 +143,7 @@ Public Class clsSheep
     End Set
   End Property
 
-  Public Property FoetusCount As Integer
+  Public Property LambBirthWeight As Integer
     Get
       Return m_Wc
     End Get
@@ -198,7 +198,7 @@ Public Class clsSheep
     End Set
   End Property
 
-  Public Property BaselineTemperature As Single
+  Public Property PreviousTemperature As Single
     Get
       Return m_Tp
     End Get
@@ -591,7 +591,6 @@ Public Class clsSheep
     Dim i As Integer = -1
     For Each Fd In Me.Ration 'load the feed list
       i += 1
-      Dim Fdname As String = Fd.FeedName
       Qty = QtyFed.Item(i)
 
       Me.DMI += Qty
@@ -1415,7 +1414,6 @@ Public Class clsSheep
     For Each Fd As clsFeed In Me.Ration
       i += 1
       Dim Quantity As Single = Me.QtyFed.Item(i)
-      Dim FedName As String = Fd.FeedName
 
       'Adjust for ruminal deficiency
       If Me.BACT(i) > 0 Then
@@ -1960,8 +1958,8 @@ Public Class clsSheep
 
   Sub MaintenanceEnergyRequirements()
 
-    ' 0.91% is added per degree of BaselineTemperature below 20. For example, 10 °C gives 1.091.
-    Me.TemperatureAdjustment = 1 + 0.0091 * (20 - Me.BaselineTemperature)
+    ' 0.91% is added per degree of PreviousTemperature below 20. For example, 10 °C gives 1.091.
+    Me.TemperatureAdjustment = 1 + 0.0091 * (20 - Me.PreviousTemperature)
     Me.MaintenanceScale = 1
 
     'activity
@@ -2029,16 +2027,15 @@ Public Class clsSheep
       Me.CoatInsulationBase = 120
     End If
 
-    Dim f1 As Single = Me.CoatInsulationBase / (Me.CoatInsulationBase + Me.ReferenceThermalLength)
+    Dim f1 As Single = Me.CoatInsulationBase / (Me.CoatInsulationBase + Me.WoolDepth)
     Me.EnvironmentalIndex = (f1 * (1 / (0.481 + (0.326 * ((Me.Wind + 0.36) ^ 0.5))))) + (Me.CoatInsulationBase * (Math.Log(1 / f1)) * (Me.ConvectiveCoefficient - (0.017 * ((Me.Wind + 0.36) ^ 0.5))))
 
     ' Heat production is maintenance ME plus 35.6% of ME above maintenance, converted to MJ.
     Me.HeatProduction = ((Me.MEm_WO_ColdStress + ((Me.MEI - Me.MEm_WO_ColdStress) * 0.356)) * 4.184)
     Me.BaseInsulation = 1.3
 
-    ' Rain reduces the external insulation by up to 30% as Rainfall / ReferenceThermalLength
-    ' grows.
-    Me.Itot = Me.BaseInsulation + ((1 - 0.3 * (1 - Math.Exp(-1.5 * Me.Rainfall / Me.ReferenceThermalLength))) * Me.EnvironmentalIndex)
+    ' Rain reduces the external insulation by up to 30% as Rainfall / WoolDepth grows.
+    Me.Itot = Me.BaseInsulation + ((1 - 0.3 * (1 - Math.Exp(-1.5 * Me.Rainfall / Me.WoolDepth))) * Me.EnvironmentalIndex)
 
     Dim K1 As Single = Me.HeatProduction / Me.SurfaceArea * Me.Itot
     Me.LCT = 39 + (Me.EfficiencyFactor * Me.EnvironmentalIndex) - K1
@@ -2097,9 +2094,9 @@ Public Class clsSheep
   Sub PregnancyEnergyRequirements()
 
     If Me.DaysPreg > 0 Then
-      ' FoetusCount / 4 scales the requirement, so the default of 4 gives a factor of 1.
-      Me.NEPreg = 36.9644 * Math.Exp(-11.465 * Math.Exp(-0.00643 * Me.DaysPreg) - 0.00643 * Me.DaysPreg) * (Me.FoetusCount / 4)
-      Me.NEc = Math.Exp(7.649 - 11.465 * Math.Exp(-0.00643 * Me.DaysPreg)) * (Me.FoetusCount / 4) * 0.0737 * Math.Exp(-0.00643 * Me.DaysPreg)
+      ' LambBirthWeight / 4 scales the requirement, so the default of 4 gives a factor of 1.
+      Me.NEPreg = 36.9644 * Math.Exp(-11.465 * Math.Exp(-0.00643 * Me.DaysPreg) - 0.00643 * Me.DaysPreg) * (Me.LambBirthWeight / 4)
+      Me.NEc = Math.Exp(7.649 - 11.465 * Math.Exp(-0.00643 * Me.DaysPreg)) * (Me.LambBirthWeight / 4) * 0.0737 * Math.Exp(-0.00643 * Me.DaysPreg)
       Me.MEc = Me.NEc / kpreg
 
       ' Pregnancy energy is only charged after day 63. MEc × 0.239 converts MJ to Mcal.
@@ -2145,7 +2142,7 @@ Public Class clsSheep
       Else
         ' When ME is below maintenance, 0.805 of the ME deficit is taken as negative retained
         ' energy.
-        Me.RE = CDbl(0.805!) * Me.MEGrowth
+        Me.RE = 0.805! * Me.MEGrowth
       End If
 
       ' GainLossRateAdj is 2·RE/NEm - 1, and the 4.184 factors cancel. RE at half of NEm gives 0.
@@ -2265,7 +2262,7 @@ Public Class clsSheep
 
     If Me.DaysPreg > 0 Then
       Me.ProteinRetentionFactor = Math.Exp(11.347 - 11.22 * Math.Exp(-0.00601 * Me.DaysPreg))
-      Me.NPPreg = ((Me.FoetusCount / 4) * (0.0674 * Math.Exp(-0.00601 * Me.DaysPreg))) * Me.ProteinRetentionFactor
+      Me.NPPreg = ((Me.LambBirthWeight / 4) * (0.0674 * Math.Exp(-0.00601 * Me.DaysPreg))) * Me.ProteinRetentionFactor
 
       ' Pregnancy protein, like energy, is only charged after day 63.
       If Me.DaysPreg > 63 Then
@@ -2610,9 +2607,9 @@ Public Class clsSheep
 
       iota1 = Me.DaysinMilk
       loweriota = 28
-      ' pi_max is the relative peak intake after parturition. It is larger when FoetusCount
+      ' pi_max is the relative peak intake after parturition. It is larger when LambBirthWeight
       ' exceeds 4.
-      If Me.FoetusCount > 4 Then
+      If Me.LambBirthWeight > 4 Then
         pi_max = 0.88
       Else
         pi_max = 0.66
@@ -2641,7 +2638,7 @@ Public Class clsSheep
       Dim sigma2 As Single
       Dim sigma1 As Single
 
-      If Me.FoetusCount > 4 Then
+      If Me.LambBirthWeight > 4 Then
         pi_max = 0.88
         ' Case Is clauses are tested in order and the first match wins, so each band covers the
         ' days above the previous bound. For example, iota1 = -30 takes the <= -21 band.
@@ -2798,11 +2795,11 @@ Public Class clsSheep
 
       ' Five or more weeks before lambing means DaysPreg ≤ 112, e.g. (147 - 112) / 7 = 5.
       If Me.WeeksFromLambing >= 5 Then
-        Me.CaPreg = 0.6 * Me.FoetusCount
-        Me.PPreg = 0.25 * Me.FoetusCount
+        Me.CaPreg = 0.6 * Me.LambBirthWeight
+        Me.PPreg = 0.25 * Me.LambBirthWeight
       Else
-        Me.CaPreg = 1.1 * Me.FoetusCount
-        Me.PPreg = 0.5 * Me.FoetusCount
+        Me.CaPreg = 1.1 * Me.LambBirthWeight
+        Me.PPreg = 0.5 * Me.LambBirthWeight
       End If
     End If
 
@@ -2887,15 +2884,15 @@ Public Class clsSheep
     Me.SBW = 50                    'shrunk body weight (kg)
     Me.BCS = 3                     'body condition score
     Me.SRWat25 = 50                'reference weight at BCS 2.5 (kg)
-    Me.ReferenceThermalLength = 50
+    Me.WoolDepth = 50
     Me.DaysPreg = 0                'time after conception (d)
-    Me.FoetusCount = 4
+    Me.LambBirthWeight = 4
     Me.MilkYield = 1.5             'milk yield (kg/d)
     Me.MilkProteinPercent = 5.2    'true protein (%)
     Me.MilkFatPercent = 6.5        'fat (%)
     Me.Wool = 2.5                  'clean wool production (kg/yr)
     Me.AmbientTemperature = 20
-    Me.BaselineTemperature = 20
+    Me.PreviousTemperature = 20
     Me.Wind = 0
     Me.Rainfall = 0
     Me.HDist = 0
@@ -2918,10 +2915,10 @@ Public Class clsSheep
         Me.Age = 2 'years
         Me.SBW = 50
         Me.SRWat25 = 50
-        Me.ReferenceThermalLength = 50
+        Me.WoolDepth = 50
         Me.DaysPreg = 0
         Me.DaysinMilk = 0
-        Me.FoetusCount = 4
+        Me.LambBirthWeight = 4
         Me.MilkYield = 0
         Me.MilkProteinPercent = 0
         Me.MilkFatPercent = 0
@@ -2931,10 +2928,10 @@ Public Class clsSheep
         Me.Age = 2 'years
         Me.SBW = 70
         Me.SRWat25 = 70
-        Me.ReferenceThermalLength = 50
+        Me.WoolDepth = 50
         Me.DaysPreg = 0
         Me.DaysinMilk = 0
-        Me.FoetusCount = 0
+        Me.LambBirthWeight = 0
         Me.MilkYield = 0
         Me.MilkProteinPercent = 0
         Me.MilkFatPercent = 0
@@ -2944,10 +2941,10 @@ Public Class clsSheep
         Me.Age = 2 'years
         Me.SBW = 60
         Me.SRWat25 = 60
-        Me.ReferenceThermalLength = 50
+        Me.WoolDepth = 50
         Me.DaysPreg = 0
         Me.DaysinMilk = 0
-        Me.FoetusCount = 0
+        Me.LambBirthWeight = 0
         Me.MilkYield = 0
         Me.MilkProteinPercent = 0
         Me.MilkFatPercent = 0
@@ -2957,10 +2954,10 @@ Public Class clsSheep
         Me.Age = 0.4 'years
         Me.SBW = 30
         Me.SRWat25 = 70
-        Me.ReferenceThermalLength = 50
+        Me.WoolDepth = 50
         Me.DaysPreg = 0
         Me.DaysinMilk = 0
-        Me.FoetusCount = 0
+        Me.LambBirthWeight = 0
         Me.MilkYield = 0
         Me.MilkProteinPercent = 0
         Me.MilkFatPercent = 0
@@ -2970,11 +2967,10 @@ Public Class clsSheep
         Me.Age = 0.4 'years
         Me.SBW = 30
         Me.SRWat25 = 50
-        Me.ReferenceThermalLength = 50
-        ' Note: no comment here.
+        Me.WoolDepth = 50
         Me.DaysPreg = 0
         Me.DaysinMilk = 0
-        Me.FoetusCount = 0
+        Me.LambBirthWeight = 0
         Me.MilkYield = 0
         Me.MilkProteinPercent = 0
         Me.MilkFatPercent = 0
@@ -2987,10 +2983,10 @@ Public Class clsSheep
         Me.Age = 2 'years
         Me.SBW = 50
         Me.SRWat25 = 50
-        Me.ReferenceThermalLength = 50
+        Me.WoolDepth = 50
         Me.DaysPreg = 0
         Me.DaysinMilk = 0
-        Me.FoetusCount = 4
+        Me.LambBirthWeight = 4
         Me.MilkYield = 1.5
         Me.MilkProteinPercent = 5.2
         Me.MilkFatPercent = 6.5
@@ -3000,7 +2996,7 @@ Public Class clsSheep
     ' BCS and the environment are set the same way for every type after the Select.
     Me.BCS = 3       'body condition score
     Me.AmbientTemperature = 20
-    Me.BaselineTemperature = 20
+    Me.PreviousTemperature = 20
     Me.Wind = 0
     Me.Rainfall = 0
     Me.HDist = 0

@@ -197,12 +197,12 @@ Partial Public Class frmSheep
         FBW = modSheep.RM.GetString("rpFBW") & "  " & Format$(modSheep.Sheep.FBW * WeightFactor, "0.00") & MetricUnit
         SBW = modSheep.RM.GetString("rpSBW") & "  " & Format$(modSheep.Sheep.SBW * WeightFactor, "0") & MetricUnit
         SRW = modSheep.RM.GetString("rpSRW") & "  " & Format$(modSheep.Sheep.SRWat25 * WeightFactor, "0") & MetricUnit
-        WoolDepth = modSheep.RM.GetString("mnWoolDepth") & ":  " & Format$(modSheep.Sheep.ReferenceThermalLength, "0") & modSheep.RM.GetString("unMM")
+        WoolDepth = modSheep.RM.GetString("mnWoolDepth") & ":  " & Format$(modSheep.Sheep.WoolDepth, "0") & modSheep.RM.GetString("unMM")
         WoolProduction = modSheep.RM.GetString("mnWoolProduction") & ":  " & Format$(modSheep.Sheep.Wool, "0") & " " & modSheep.RM.GetString("unKGYr")
 
         ProgressBar.Value = ProgressBar.Value + ProgressStep
         Tc = modSheep.RM.GetString("mnTemp") & ":  " & Format$(modSheep.Sheep.AmbientTemperature, "0.0") & " " & modSheep.RM.GetString("unDegC")
-        Tp = modSheep.RM.GetString("mnPrevTemp") & ":  " & Format$(modSheep.Sheep.BaselineTemperature, "0.0") & " " & modSheep.RM.GetString("unDegC")
+        Tp = modSheep.RM.GetString("mnPrevTemp") & ":  " & Format$(modSheep.Sheep.PreviousTemperature, "0.0") & " " & modSheep.RM.GetString("unDegC")
         Wind = modSheep.RM.GetString("mnWind") & ":  " & Format$(modSheep.Sheep.Wind, "0.0") & " " & modSheep.RM.GetString("unKPH")
         Rainfall = modSheep.RM.GetString("mnRainfall") & ":  " & Format$(modSheep.Sheep.Rainfall, "0") & " " & modSheep.RM.GetString("unMMDay")
         HDist = modSheep.RM.GetString("mnHDist") & ":  " & Format$(modSheep.Sheep.HDist, "0.0") & " " & modSheep.RM.GetString("unKMDay")
@@ -217,7 +217,7 @@ Partial Public Class frmSheep
 
         ' This value is scaled by the same weight factor as the body weights, so it prints in kg
         ' or lb with MetricUnit.
-        Wc = modSheep.RM.GetString("mnLambBW") & ":  " & Format$(modSheep.Sheep.FoetusCount * WeightFactor, "0.00") & MetricUnit
+        Wc = modSheep.RM.GetString("mnLambBW") & ":  " & Format$(modSheep.Sheep.LambBirthWeight * WeightFactor, "0.00") & MetricUnit
         ' Per-day quantities use DailyWeightFactor together with MetricDay, so the figure and its unit
         ' change together.
         Yn = modSheep.RM.GetString("rpMilkYield") & "  " & Format$(modSheep.Sheep.MilkYield * DailyWeightFactor, "0.000") & MetricDay

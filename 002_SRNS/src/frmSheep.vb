@@ -493,10 +493,10 @@ Partial Public Class frmSheep
         txtBW.Value = .FBW
       End If
       txtSRW.Value = .SRWat25
-      txtF.Value = .ReferenceThermalLength
+      txtF.Value = .WoolDepth
       txtWool.Value = .Wool
       txtTc.Value = .AmbientTemperature
-      txtTp.Value = .BaselineTemperature
+      txtTp.Value = .PreviousTemperature
       txtWind.Value = .Wind
       txtRainfall.Value = .Rainfall
       txtHDist.Value = .HDist
@@ -504,7 +504,7 @@ Partial Public Class frmSheep
       txtBCS.Value = .BCS
       txtDaysPreg.Value = .DaysPreg
       txtDaysinMilk.Value = .DaysinMilk
-      txtWc.Value = .FoetusCount
+      txtWc.Value = .LambBirthWeight
       txtYn.Value = .MilkYield
       txtPQ.Value = .MilkFatPercent
       txtPP.Value = .MilkProteinPercent
@@ -541,17 +541,17 @@ Partial Public Class frmSheep
         .FBW = txtBW.Value
       End If
       .SRWat25 = txtSRW.Value
-      .ReferenceThermalLength = txtF.Value
+      .WoolDepth = txtF.Value
       .Wool = txtWool.Value
       .AmbientTemperature = txtTc.Value
-      .BaselineTemperature = txtTp.Value
+      .PreviousTemperature = txtTp.Value
       .Wind = txtWind.Value
       .Rainfall = txtRainfall.Value
       .HDist = txtHDist.Value
       .VDist = txtVDist.Value
       .DaysPreg = txtDaysPreg.Value
       .DaysinMilk = txtDaysinMilk.Value
-      .FoetusCount = txtWc.Value
+      .LambBirthWeight = txtWc.Value
       .MilkYield = txtYn.Value
       .MilkFatPercent = txtPQ.Value
       .MilkProteinPercent = txtPP.Value

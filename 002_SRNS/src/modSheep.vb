@@ -422,15 +422,15 @@ Module modSheep
                     .FBW = sr.ReadLine
                     .BCS = sr.ReadLine
                     .SRWat25 = sr.ReadLine
-                    .ReferenceThermalLength = sr.ReadLine
+                    .WoolDepth = sr.ReadLine
                     .DaysPreg = sr.ReadLine
-                    .FoetusCount = sr.ReadLine
+                    .LambBirthWeight = sr.ReadLine
                     .MilkYield = sr.ReadLine
                     .MilkProteinPercent = sr.ReadLine
                     .MilkFatPercent = sr.ReadLine
                     .Wool = sr.ReadLine
                     .AmbientTemperature = sr.ReadLine
-                    .BaselineTemperature = sr.ReadLine
+                    .PreviousTemperature = sr.ReadLine
                     .Wind = sr.ReadLine
                     .Rainfall = sr.ReadLine
                     .HDist = sr.ReadLine
@@ -533,15 +533,15 @@ Module modSheep
             sw.WriteLine(.FBW)
             sw.WriteLine(.BCS)
             sw.WriteLine(.SRWat25)
-            sw.WriteLine(.ReferenceThermalLength)
+            sw.WriteLine(.WoolDepth)
             sw.WriteLine(.DaysPreg)
-            sw.WriteLine(.FoetusCount)
+            sw.WriteLine(.LambBirthWeight)
             sw.WriteLine(.MilkYield)
             sw.WriteLine(.MilkProteinPercent)
             sw.WriteLine(.MilkFatPercent)
             sw.WriteLine(.Wool)
             sw.WriteLine(.AmbientTemperature)
-            sw.WriteLine(.BaselineTemperature)
+            sw.WriteLine(.PreviousTemperature)
             sw.WriteLine(.Wind)
             sw.WriteLine(.Rainfall)
             sw.WriteLine(.HDist)

@@ -1,4 +1,4 @@
-''' <summary>Issue 8: Add Feeds and the personal library, on libraries installed in the temporary home.</summary>
+''' <summary>Add Feeds and the personal library, on libraries installed in the temporary home.</summary>
 Public Class FeedLibraryTests
     Inherits SrnsTest
 

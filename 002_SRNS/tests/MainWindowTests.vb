@@ -1,6 +1,6 @@
 Imports System.Text.RegularExpressions
 
-''' <summary>Issue 7: the main window's commands, used through the form as the program joins them.</summary>
+''' <summary>The main window's commands, used through the form as the program joins them.</summary>
 Public Class MainWindowTests
     Inherits SrnsTest
 

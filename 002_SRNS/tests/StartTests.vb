@@ -1,4 +1,4 @@
-''' <summary>Issue 6: the start's own steps, the Inputs tab, simulation files and the computation.</summary>
+''' <summary>The start's own steps, the Inputs tab, simulation files and the computation.</summary>
 Public Class StartTests
     Inherits SrnsTest
 

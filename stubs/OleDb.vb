@@ -8,10 +8,14 @@
 ' "Imports System.Data.OleDb", so the callers bind to them unchanged.
 ' The file named by "Data Source=" in the connection string is a SQLite database file; its
 ' backslashes are turned into slashes for this machine. Provider= and the Jet password are not
-' used. SQL is passed to SQLite as given, and "?" placeholders are bound in the order the
-' values were added with AddWithValue (the parameter names are labels only, as in OLE DB).
+' used. SQL is passed to SQLite as given, except that a quoted literal that reads as a number
+' in the current culture ('44,5' under es-ES) is written as that number, as Jet stores it; other
+' quoted literals stay. "?" placeholders are bound in the order the values were added with
+' AddWithValue (the parameter names are labels only, as in OLE DB).
 Imports System.Data
 Imports System.Data.Common
+Imports System.Globalization
+Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
 ''' <summary>
@@ -84,6 +88,8 @@ Public Class OleDbCommand
     Private ReadOnly Params As OleDbParameterCollection
 
     Public Sub New(ByVal CommandText As String, ByVal Connection As OleDbConnection)
+        Dim Number As Double
+        CommandText = Regex.Replace(CommandText, "'([^']*)'", Function(Literal) If(Double.TryParse(Literal.Groups(1).Value, NumberStyles.Float, CultureInfo.CurrentCulture, Number), Number.ToString("R", CultureInfo.InvariantCulture), Literal.Value))
         Cmd = New SqliteCommand(CommandText, Connection.Db)
         Params = New OleDbParameterCollection(Cmd.Parameters)
     End Sub

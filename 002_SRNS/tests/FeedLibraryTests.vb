@@ -69,8 +69,11 @@ Public Class FeedLibraryTests
         ' Saved where numbers are written with a decimal comma.
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Assert.Equal({"Save Feed to Library"}, Answering(Sub() Frm.btnSaveToLib.PerformClick(), "OK"))
+        ' Replaced there too: the replacing values keep their decimals.
+        CType(Sheep.Ration(0), clsFeed).CP = 11.25!
+        Assert.Equal({"Feed Already in Library", "Feed Library Updated"}, Answering(Sub() Frm.btnSaveToLib.PerformClick(), "Yes", "OK"))
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
-        Assert.Equal({"88.00", "10.50"}, UserLibraryPreview("Grass Hay"))
+        Assert.Equal({"88.00", "11.25"}, UserLibraryPreview("Grass Hay"))
 
         Assert.Equal({"Remove from Library: Grass Hay", "Feed Removed"}, Answering(Sub() Frm.btnRemoveFromLib.PerformClick(), "OK", "OK"))
         Assert.Null(UserLibraryPreview("Grass Hay"))
